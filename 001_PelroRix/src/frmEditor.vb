@@ -26,7 +26,7 @@ Public Class frmEditor
 
     Public CErrors As System.CodeDom.Compiler.CompilerErrorCollection
     Dim LogListMeta As New Collection
-    Const LineOffset = 23
+    Const LineOffset = 29
 
     Public myFileName As String = ""
     Public myFullFileName As String = ""

@@ -1528,6 +1528,7 @@ Public Class frmMain
 
     Private Sub ResourcesToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ResourcesToolStripMenuItem.Click
         Dim FRM As New frmRes
+        FRM.ResFolder = currentDevFolder & "\res"
         FRM.ShowDialog()
     End Sub
 

@@ -54,243 +54,243 @@ Partial Public Class MCXeditor
             My.Resources.gear2, "", False, AddressOf mcxFileCopy)
 
         AddFunction("mcx.files.res.getresource", "GetResource", "/files/res", "mcx.files.res.getresource",
-            My.Resources.gear2, "", False, AddressOf mcxFilesResGetResource)
+            My.Resources.gear2, "", False, AddressOf mcxGetResource)
 
         AddFunction("mcx.files.res.saveresource", "SaveResource", "/files/res", "mcx.files.res.saveresource",
-            My.Resources.gear2, "", False, AddressOf mcxFilesResSaveResource)
+            My.Resources.gear2, "", False, AddressOf mcxSaveResource)
 
         AddFunction("mcx.files.emptyrecyclebin", "EmptyRecycleBin", "/files", "mcx.files.emptyrecyclebin",
-            My.Resources.gear2, "", False, AddressOf mcxFilesEmptyRecycleBin)
+            My.Resources.gear2, "", False, AddressOf mcxEmptyRecycleBin)
 
         AddFunction("mcx.files.showfileopendialog", "ShowFileOpenDialog", "/files", "mcx.files.showfileopendialog",
-            My.Resources.gear2, "", False, AddressOf mcxFilesShowFileOpenDialog)
+            My.Resources.gear2, "", False, AddressOf mcxShowFileOpenDialog)
 
         AddFunction("mcx.files.showfilesavedialog", "ShowFileSaveDialog", "/files", "mcx.files.showfilesavedialog",
-            My.Resources.gear2, "", False, AddressOf mcxFilesShowFileSaveDialog)
+            My.Resources.gear2, "", False, AddressOf mcxShowFileSaveDialog)
 
         AddFunction("mcx.files.showdirectorydialog", "ShowDirectoryDialog", "/files", "mcx.files.showdirectorydialog",
-            My.Resources.gear2, "", False, AddressOf mcxFilesShowDirectoryDialog)
+            My.Resources.gear2, "", False, AddressOf mcxShowDirectoryDialog)
 
         AddFunction("mcx.files.filetouch", "FileTouch", "/files", "mcx.files.filetouch",
-            My.Resources.gear2, "", False, AddressOf mcxFilesTouch)
+            My.Resources.gear2, "", False, AddressOf mcxFileTouch)
 
         AddFunction("mcx.files.waitfile", "WaitFile", "/files", "mcx.files.waitfile",
-            My.Resources.gear2, "", False, AddressOf mcxFilesWaitFile)
+            My.Resources.gear2, "", False, AddressOf mcxWaitFile)
 
         AddFunction("mcx.files.waitfilechanged", "WaitFileChanged", "/files", "mcx.files.waitfilechanged",
-            My.Resources.gear2, "", False, AddressOf mcxFilesWaitFileChanged)
+            My.Resources.gear2, "", False, AddressOf mcxWaitFileChanged)
 
         ' From here on almost every action passes an empty second argument. Only the mouse "Klick"
         ' entry sets one.
         AddFunction("mcx.files.WaitFileDelete", "", "/files", "mcx.files.waitfiledelete",
-            My.Resources.gear2, "", False, AddressOf mcxFilesWaitFileDelete)
+            My.Resources.gear2, "", False, AddressOf mcxWaitFileDelete)
 
         AddFunction("mcx.files.SetFileAttribute", "", "/files", "mcx.files.SetFileAttribute",
-            My.Resources.gear2, "", False, AddressOf mcxFilesSetFileAttribute)
+            My.Resources.gear2, "", False, AddressOf mcxSetFileAttribute)
 
         AddFunction("mcx.files.FileRead", "", "/files", "mcx.files.FileRead",
-            My.Resources.gear2, "", False, AddressOf mcxFilesFileRead)
+            My.Resources.gear2, "", False, AddressOf mcxFileRead)
 
         AddFunction("mcx.files.FileWrite", "", "/files", "mcx.files.FileWrite",
-            My.Resources.gear2, "", False, AddressOf mcxFilesFileWrite)
+            My.Resources.gear2, "", False, AddressOf mcxFileWrite)
 
         'MyCode5 Fenster
         AddFunction("mcx.window.WaitWindow", "", "/window", "window.WaitWindow",
-            My.Resources.gear2, "", False, AddressOf mcxWindowWaitWindow)
+            My.Resources.gear2, "", False, AddressOf mcxWindowWait)
 
         AddFunction("mcx.window.WatchWindow", "", "/window", "window.WatchWindow",
-            My.Resources.gear2, "", False, AddressOf mcxWindowWatchWindow)
+            My.Resources.gear2, "", False, AddressOf mcxWatchWindow)
 
         AddFunction("mcx.window.WaitWindowActiveChange", "", "/window", "window.WaitWindowActiveChange",
-            My.Resources.gear2, "", False, AddressOf mcxWindowWaitWindowActiveChange)
+            My.Resources.gear2, "", False, AddressOf mcxWindowWaitActiveChange)
 
         AddFunction("mcx.window.CenterWindow", "", "/window", "window.CenterWindow",
-            My.Resources.gear2, "", False, AddressOf mcxWindowCenterWindow)
+            My.Resources.gear2, "", False, AddressOf mcxWindowCenter)
 
         AddFunction("mcx.window.CloseWindow", "", "/window", "window.CloseWindow",
-            My.Resources.gear2, "", False, AddressOf mcxWindowCloseWindow)
+            My.Resources.gear2, "", False, AddressOf mcxWindowClose)
 
         AddFunction("mcx.window.ActivateWindow", "", "/window", "window.ActivateWindow",
-            My.Resources.gear2, "", False, AddressOf mcxWindowActivateWindow)
+            My.Resources.gear2, "", False, AddressOf mcxWindowActivate)
 
         AddFunction("mcx.window.FindWindow", "", "/window", "window.FindWindow",
-            My.Resources.gear2, "", False, AddressOf mcxWindowFindWindow)
+            My.Resources.gear2, "", False, AddressOf mcxWindowFind)
 
         AddFunction("mcx.window.MinimizeWindow", "", "/window", "window.MinimizeWindow",
-            My.Resources.gear2, "", False, AddressOf mcxWindowMinimizeWindow)
+            My.Resources.gear2, "", False, AddressOf mcxWindowMinimize)
 
         AddFunction("mcx.window.MaximizeWindow", "", "/window", "window.MaximizeWindow",
-            My.Resources.gear2, "", False, AddressOf mcxWindowMaximizeWindow)
+            My.Resources.gear2, "", False, AddressOf mcxWindowMaximize)
 
         AddFunction("mcx.window.RestoreWindow", "", "/window", "window.RestoreWindow",
-            My.Resources.gear2, "", False, AddressOf mcxWindowRestoreWindow)
+            My.Resources.gear2, "", False, AddressOf mcxWindowRestore)
 
         AddFunction("mcx.window.HideWindow", "", "/window", "window.HideWindow",
-            My.Resources.gear2, "", False, AddressOf mcxWindowHideWindow)
+            My.Resources.gear2, "", False, AddressOf mcxWindowHide)
 
         AddFunction("mcx.window.ShowWindow", "", "/window", "window.ShowWindow",
-            My.Resources.gear2, "", False, AddressOf mcxWindowShowWindow)
+            My.Resources.gear2, "", False, AddressOf mcxWindowShow)
 
         AddFunction("mcx.window.GetWindowPosition", "", "/window", "window.GetWindowPosition",
-            My.Resources.gear2, "", False, AddressOf mcxWindowGetWindowPosition)
+            My.Resources.gear2, "", False, AddressOf mcxWindowGetPosition)
 
         AddFunction("mcx.window.SetWindowPosition", "", "/window", "window.SetWindowPosition",
-            My.Resources.gear2, "", False, AddressOf mcxWindowSetWindowPosition)
+            My.Resources.gear2, "", False, AddressOf mcxWindowSetPosition)
 
         AddFunction("mcx.window.WindowOnTop", "", "/window", "window.WindowOnTop",
-            My.Resources.gear2, "", False, AddressOf mcxWindowWindowOnTop)
+            My.Resources.gear2, "", False, AddressOf mcxWindowOnTop)
 
         AddFunction("mcx.window.ActiveWindow", "", "/window", "window.ActiveWindow",
-            My.Resources.gear2, "", False, AddressOf mcxWindowActiveWindow)
+            My.Resources.gear2, "", False, AddressOf mcxActiveWindow)
 
         AddFunction("mcx.window.GetWindowSize", "", "/window", "window.GetWindowSize",
-            My.Resources.gear2, "", False, AddressOf mcxWindowGetWindowSize)
+            My.Resources.gear2, "", False, AddressOf mcxGetWindowSize)
 
         AddFunction("mcx.window.SetWindowSize", "", "/window", "window.SetWindowSize",
-            My.Resources.gear2, "", False, AddressOf mcxWindowSetWindowSize)
+            My.Resources.gear2, "", False, AddressOf mcxSetWindowSize)
 
         AddFunction("mcx.window.GetWindowTitle", "", "/window", "window.GetWindowTitle",
-            My.Resources.gear2, "", False, AddressOf mcxWindowGetWindowTitle)
+            My.Resources.gear2, "", False, AddressOf mcxGetWindowTitle)
 
         AddFunction("mcx.window.SetWindowTitle", "", "/window", "window.SetWindowTitle",
-            My.Resources.gear2, "", False, AddressOf mcxWindowSetWindowTitle)
+            My.Resources.gear2, "", False, AddressOf mcxSetWindowTitle)
 
         AddFunction("mcx.window.CloseAllWindows", "", "/window", "window.CloseAllWindows",
-            My.Resources.gear2, "", False, AddressOf mcxWindowCloseAllWindows)
+            My.Resources.gear2, "", False, AddressOf mcxCloseAllWindows)
 
         AddFunction("mcx.window.MaximizeAllWindows", "", "/window", "window.MaximizeAllWindows",
-            My.Resources.gear2, "", False, AddressOf mcxWindowMaximizeAllWindows)
+            My.Resources.gear2, "", False, AddressOf mcxMaximizeAllWindows)
 
         AddFunction("mcx.window.MinimizeAllWindows", "", "/window", "window.MinimizeAllWindows",
-            My.Resources.gear2, "", False, AddressOf mcxWindowMinimizeAllWindows)
+            My.Resources.gear2, "", False, AddressOf mcxMinimizeAllWindows)
 
         AddFunction("mcx.window.RestoreAllWindows", "", "/window", "window.RestoreAllWindows",
-            My.Resources.gear2, "", False, AddressOf mcxWindowRestoreAllWindows)
+            My.Resources.gear2, "", False, AddressOf mcxRestoreAllWindows)
 
         AddFunction("mcx.window.FlashWindow", "", "/window", "window.FlashWindow",
-            My.Resources.gear2, "", False, AddressOf mcxWindowFlash)
+            My.Resources.gear2, "", False, AddressOf mcxFlashWindow)
 
         'MyCodeX5 Tastatursachen
         AddFunction("mcx.kb.text", "", "/keyboard", "mcx.kb.text",
-            My.Resources.gear2, "tastatur,keyboard,senden,sendtext,textsend,text,send", False, AddressOf mcxKbText)
+            My.Resources.gear2, "tastatur,keyboard,senden,sendtext,textsend,text,send", False, AddressOf mcxText)
 
         ' Of all the actions, only the text entry above passes a comma-separated keyword list as
         ' the sixth argument. Every other action passes an empty string.
         AddFunction("mcx.kb.key", "", "/keyboard", "mcx.kb.key",
-            My.Resources.gear2, "", False, AddressOf mcxKbKey)
+            My.Resources.gear2, "", False, AddressOf mcxKey)
 
         AddFunction("mcx.kb.BlockInput", "", "/keyboard", "mcx.kb.BlockInput",
-            My.Resources.gear2, "", False, AddressOf mcxKbBlockInput)
+            My.Resources.gear2, "", False, AddressOf mcxBlockInput)
 
 
         'MyCodeX5 Mausefunktionen
         AddFunction("mcx.mouse.click", "Klick", "/mouse", "mcx.mouse.text",
-           My.Resources.gear2, "", False, AddressOf mcxMouseText)
+           My.Resources.gear2, "", False, AddressOf mcxClick)
 
         AddFunction("mcx.mouse.MousePos", "", "/mouse", "mcx.mouse.MousePos",
-           My.Resources.gear2, "", False, AddressOf mcxMouseMousePos)
+           My.Resources.gear2, "", False, AddressOf mcxMousePos)
 
         AddFunction("mcx.mouse.DriveMouse", "", "/mouse", "mcx.mouse.DriveMouse",
-           My.Resources.gear2, "", False, AddressOf mcxMouseDriveMouse)
+           My.Resources.gear2, "", False, AddressOf mcxDriveMouse)
 
         AddFunction("mcx.mouse.CurColor", "", "/mouse", "mcx.mouse.CurColor",
-           My.Resources.gear2, "", False, AddressOf mcxMouseCurColor)
+           My.Resources.gear2, "", False, AddressOf mcxCurColor)
 
         AddFunction("mcx.mouse.CurColorWait", "", "/mouse", "mcx.mouse.CurColorWait",
-           My.Resources.gear2, "", False, AddressOf mcxMouseCurColorWait)
+           My.Resources.gear2, "", False, AddressOf mcxCurColorWait)
 
         AddFunction("mcx.mouse.CurColorWatch", "", "/mouse", "mcx.mouse.CurColorWatch",
-           My.Resources.gear2, "", False, AddressOf mcxMouseCurColorWatch)
+           My.Resources.gear2, "", False, AddressOf mcxCurColorWatch)
 
         AddFunction("mcx.mouse.MouseDownL", "", "/mouse", "mcx.mouse.MouseDownL",
-           My.Resources.gear2, "", False, AddressOf mcxMouseMouseDownL)
+           My.Resources.gear2, "", False, AddressOf mcxMouseDownL)
 
         AddFunction("mcx.mouse.MouseUpL", "", "/mouse", "mcx.mouse.MouseUpL",
-           My.Resources.gear2, "", False, AddressOf mcxMouseMouseUpL)
+           My.Resources.gear2, "", False, AddressOf mcxMouseUpL)
 
         AddFunction("mcx.mouse.MouseDownM", "", "/mouse", "mcx.mouse.MouseDownM",
-           My.Resources.gear2, "", False, AddressOf mcxMouseMouseDownM)
+           My.Resources.gear2, "", False, AddressOf mcxMouseDownM)
 
         AddFunction("mcx.mouse.MouseUpM", "", "/mouse", "mcx.mouse.MouseUpM",
-           My.Resources.gear2, "", False, AddressOf mcxMouseMouseUpM)
+           My.Resources.gear2, "", False, AddressOf mcxMouseUpM)
 
         AddFunction("mcx.mouse.MouseDownR", "", "/mouse", "mcx.mouse.MouseDownR",
-           My.Resources.gear2, "", False, AddressOf mcxMouseMouseDownR)
+           My.Resources.gear2, "", False, AddressOf mcxMouseDownR)
 
         AddFunction("mcx.mouse.MouseUpR", "", "/mouse", "mcx.mouse.MouseUpR",
-           My.Resources.gear2, "", False, AddressOf mcxMouseMouseUpR)
+           My.Resources.gear2, "", False, AddressOf mcxMouseUpR)
 
         AddFunction("mcx.mouse.MouseWheel", "", "/mouse", "mcx.mouse.MouseWheel",
-           My.Resources.gear2, "", False, AddressOf mcxMouseMouseWheel)
+           My.Resources.gear2, "", False, AddressOf mcxMouseWheel)
 
         AddFunction("mcx.time.Wait", "", "/time", "mcx.time.Wait",
-           My.Resources.gear2, "", False, AddressOf mcxTimeWait)
+           My.Resources.gear2, "", False, AddressOf mcxWait)
 
         AddFunction("mcx.time.WaitIdle", "", "/time", "mcx.time.WaitIdle",
-           My.Resources.gear2, "", False, AddressOf mcxTimeWaitIdle)
+           My.Resources.gear2, "", False, AddressOf mcxWaitIdle)
 
         AddFunction("mcx.time.WaitFromIdle", "", "/time", "mcx.time.WaitFromIdle",
-           My.Resources.gear2, "", False, AddressOf mcxTimeWaitFromIdle)
+           My.Resources.gear2, "", False, AddressOf mcxWaitFromIdle)
 
         AddFunction("mcx.system.StandBy", "", "/system", "mcx.system.StandBy",
-         My.Resources.gear2, "", False, AddressOf mcxSystemStandBy)
+         My.Resources.gear2, "", False, AddressOf mcxStandBy)
 
         AddFunction("mcx.system.Hibernate", "", "/system", "mcx.system.Hibernate",
-            My.Resources.gear2, "", False, AddressOf mcxSystemHibernate)
+            My.Resources.gear2, "", False, AddressOf mcxHibernate)
 
         AddFunction("mcx.system.ShutDown", "", "/system", "mcx.system.ShutDown",
-           My.Resources.gear2, "", False, AddressOf mcxSystemShutDown)
+           My.Resources.gear2, "", False, AddressOf mcxShutDown)
 
         AddFunction("mcx.system.Reboot", "", "/system", "mcx.system.Reboot",
-           My.Resources.gear2, "", False, AddressOf mcxSystemReboot)
+           My.Resources.gear2, "", False, AddressOf mcxReboot)
 
         AddFunction("mcx.system.LogOff", "", "/system", "mcx.system.LogOff",
-           My.Resources.gear2, "", False, AddressOf mcxSystemLogOff)
+           My.Resources.gear2, "", False, AddressOf mcxLogOff)
 
         AddFunction("mcx.system.LockWortskation", "", "/system", "mcx.system.LockWortskation",
-           My.Resources.gear2, "", False, AddressOf mcxSystemLockWortskation)
+           My.Resources.gear2, "", False, AddressOf mcxLockWorkstation)
 
         AddFunction("mcx.system.Clip", "", "/system", "mcx.system.Clip",
-           My.Resources.gear2, "", False, AddressOf mcxSystemClip)
+           My.Resources.gear2, "", False, AddressOf mcxClip)
 
         AddFunction("mcx.system.ClipboardWait", "", "/system", "mcx.system.ClipboardWait",
-           My.Resources.gear2, "", False, AddressOf mcxSystemClipboardWait)
+           My.Resources.gear2, "", False, AddressOf mcxClipboardWait)
 
         AddFunction("mcx.system.ClipboardWaitChange", "", "/system", "mcx.system.ClipboardWaitChange",
-           My.Resources.gear2, "", False, AddressOf mcxSystemClipboardWaitChange)
+           My.Resources.gear2, "", False, AddressOf mcxClipboardWaitChange)
 
         AddFunction("mcx.system.MonitorOff", "", "/system", "mcx.system.MonitorOff",
-           My.Resources.gear2, "", False, AddressOf mcxSystemMonitorOff)
+           My.Resources.gear2, "", False, AddressOf mcxMonitorOff)
 
         AddFunction("mcx.system.MonitorOn", "", "/system", "mcx.system.MonitorOn",
-           My.Resources.gear2, "", False, AddressOf mcxSystemMonitorOn)
+           My.Resources.gear2, "", False, AddressOf mcxMonitorOn)
 
         ' The printer actions sit in "/printer", but their fourth arguments start with
         ' "mcx.system.". Anything that looks these entries up by that value must use the strings
         ' exactly as written here.
         AddFunction("mcx.printer.DefaultPrinter", "", "/printer", "mcx.system.DefaultPrinter",
-           My.Resources.gear2, "", False, AddressOf mcxPrinterDefaultPrinter)
+           My.Resources.gear2, "", False, AddressOf mcxDefaultPrinter)
 
         AddFunction("mcx.printer.PrinterOnline", "", "/printer", "mcx.system.PrinterOnline",
-           My.Resources.gear2, "", False, AddressOf mcxPrinterPrinterOnline)
+           My.Resources.gear2, "", False, AddressOf mcxPrinterOnline)
 
         AddFunction("mcx.printer.PrintText", "", "/printer", "mcx.system.PrintText",
-           My.Resources.gear2, "", False, AddressOf mcxPrinterPrintText)
+           My.Resources.gear2, "", False, AddressOf mcxPrintText)
 
         AddFunction("mcx.system.ServiceStart", "", "/system/service", "mcx.system.ServiceStart",
-           My.Resources.gear2, "", False, AddressOf mcxSystemServiceStart)
+           My.Resources.gear2, "", False, AddressOf mcxServiceStart)
 
         AddFunction("mcx.system.ServiceStop", "", "/system/service", "mcx.system.ServiceStop",
-           My.Resources.gear2, "", False, AddressOf mcxSystemServiceStop)
+           My.Resources.gear2, "", False, AddressOf mcxServiceStop)
 
         AddFunction("mcx.system.ServiceInstall", "", "/system/service", "mcx.system.ServiceInstall",
-           My.Resources.gear2, "", False, AddressOf mcxSystemServiceInstall)
+           My.Resources.gear2, "", False, AddressOf mcxServiceInstall)
 
         AddFunction("mcx.system.ServiceUnInstall", "", "/system/service", "mcx.system.ServiceUnInstall",
-           My.Resources.gear2, "", False, AddressOf mcxSystemServiceUnInstall)
+           My.Resources.gear2, "", False, AddressOf mcxServiceUninstall)
 
         AddFunction("mcx.system.ServiceRunning", "", "/system/service", "mcx.system.ServiceRunning",
-           My.Resources.gear2, "", False, AddressOf mcxSystemServiceRunning)
+           My.Resources.gear2, "", False, AddressOf mcxServiceRunning)
 
         'Netzwerk
         AddFunction("mcx.net.FtpWelcomeMessage", "", "/net/ftp", "mcx.FtpWelcomeMessage",
@@ -369,7 +369,7 @@ Partial Public Class MCXeditor
            My.Resources.gear2, "", False, AddressOf mcxBrowserWaitClose)
 
         AddFunction("mcx.net.BrowserWaitLoad", "", "/net/browser", "mcx.net.BrowserWaitLoad",
-           My.Resources.gear2, "", False, AddressOf mcxBrowserWaitLoad)
+           My.Resources.gear2, "", False, AddressOf mcxBrowserWaitLoaded)
 
         AddFunction("mcx.net.BrowserClose", "", "/net/browser", "mcx.net.BrowserClose",
            My.Resources.gear2, "", False, AddressOf mcxBrowserClose)
@@ -387,64 +387,64 @@ Partial Public Class MCXeditor
            My.Resources.gear2, "", False, AddressOf mcxBrowserScreenshot)
 
         AddFunction("mcx.net.SetProxy", "", "/net", "mcx.net.SetProxy",
-           My.Resources.gear2, "", False, AddressOf mcxNetsetProxy)
+           My.Resources.gear2, "", False, AddressOf mcxSetProxy)
 
         AddFunction("mcx.net.Download", "", "/net", "mcx.net.Download",
-           My.Resources.gear2, "", False, AddressOf mcxNetDownload)
+           My.Resources.gear2, "", False, AddressOf mcxDownload)
 
         AddFunction("mcx.net.AddPostData", "", "/net", "mcx.net.AddPostData",
-           My.Resources.gear2, "", False, AddressOf mcxNetAddPostData)
+           My.Resources.gear2, "", False, AddressOf mcxAddPostData)
 
         AddFunction("mcx.net.Post", "", "/net", "mcx.net.Post",
-          My.Resources.gear2, "", False, AddressOf mcxNetPost)
+          My.Resources.gear2, "", False, AddressOf mcxPost)
 
         AddFunction("mcx.net.Ping", "", "/net", "mcx.net.Ping",
-         My.Resources.gear2, "", False, AddressOf mcxNetPing)
+         My.Resources.gear2, "", False, AddressOf mcxPing)
 
         'Audio
         AddFunction("mcx.audio.AudioPlay", "", "/audio", "mcx.audio.AudioPlay",
-         My.Resources.gear2, "", False, AddressOf mcxAudioAudioPlay)
+         My.Resources.gear2, "", False, AddressOf mcxAudioPlay)
 
         AddFunction("mcx.audio.AudioPlayWait", "", "/audio", "mcx.audio.AudioPlayWait",
-          My.Resources.gear2, "", False, AddressOf mcxAudioAudioPlayWait)
+          My.Resources.gear2, "", False, AddressOf mcxAudioPlayWait)
 
         AddFunction("mcx.audio.AudioPlayLoop", "", "/audio", "mcx.audio.AudioPlayLoop",
-          My.Resources.gear2, "", False, AddressOf mcxAudioAudioPlayLoop)
+          My.Resources.gear2, "", False, AddressOf mcxAudioPlayLoop)
 
         AddFunction("mcx.audio.AudioStop", "", "/audio", "mcx.audio.AudioStop",
-        My.Resources.gear2, "", False, AddressOf mcxAudioAudioStop)
+        My.Resources.gear2, "", False, AddressOf mcxAudioStop)
 
         AddFunction("mcx.audio.PlaySystemSound", "", "/audio", "mcx.audio.PlaySystemSound",
-       My.Resources.gear2, "", False, AddressOf mcxAudioPlaySystemSound)
+       My.Resources.gear2, "", False, AddressOf mcxPlaySystemSound)
 
         AddFunction("mcx.audio.AudioRecord", "", "/audio", "mcx.audio.AudioRecord",
-           My.Resources.gear2, "", False, AddressOf mcxAudioAudioRecord)
+           My.Resources.gear2, "", False, AddressOf mcxAudioRecord)
 
         AddFunction("mcx.audio.AudioRecordStop", "", "/audio", "mcx.audio.AudioRecordStop",
-         My.Resources.gear2, "", False, AddressOf mcxAudioAudioRecordStop)
+         My.Resources.gear2, "", False, AddressOf mcxAudioRecordStop)
 
         'Strings
         AddFunction("mcx.strings.MD5", "", "/strings", "mcx.strings.MD5",
-        My.Resources.gear2, "", False, AddressOf mcxStringsMd5)
+        My.Resources.gear2, "", False, AddressOf mcxMD5)
 
         AddFunction("mcx.strings.Base64", "", "/strings", "mcx.strings.Base64",
-        My.Resources.gear2, "", False, AddressOf mcxStringsBase64)
+        My.Resources.gear2, "", False, AddressOf mcxBase64)
 
         AddFunction("mcx.strings.FromBase64", "", "/strings", "mcx.strings.FromBase64",
-        My.Resources.gear2, "", False, AddressOf mcxStringsFromBase64)
+        My.Resources.gear2, "", False, AddressOf mcxFromBase64)
 
         AddFunction("mcx.strings.GeneratePassword", "", "/strings", "mcx.strings.GeneratePassword",
-        My.Resources.gear2, "", False, AddressOf mcxStringsGeneratePassword)
+        My.Resources.gear2, "", False, AddressOf mcxGeneratePassword)
 
         AddFunction("mcx.strings.PasswordBox", "", "/strings", "mcx.strings.PasswordBox",
-        My.Resources.gear2, "", False, AddressOf mcxStringsshowPasswordBox)
+        My.Resources.gear2, "", False, AddressOf mcxPasswordBox)
 
         'Graphic
         AddFunction("mcx.graphic.Screenshot", "", "/graphic", "mcx.graphic.Screenshot",
-        My.Resources.gear2, "", False, AddressOf mcxGraphicScreenshot)
+        My.Resources.gear2, "", False, AddressOf mcxScreenshot)
 
         AddFunction("mcx.graphic.ScreenshotActive", "", "/graphic", "mcx.graphic.ScreenshotActive",
-        My.Resources.gear2, "", False, AddressOf mcxGraphicScreenshotActive)
+        My.Resources.gear2, "", False, AddressOf mcxScreenshotActive)
 
         AddFunction("mcx.graphic.ClickPicture", "", "/graphic", "mcx.graphic.ClickPicture",
         My.Resources.gear2, "", False, AddressOf mcxClickPicture)
@@ -453,19 +453,19 @@ Partial Public Class MCXeditor
        My.Resources.gear2, "", False, AddressOf mcxFindPicture)
 
         AddFunction("mcx.graphic.WebcamSavePicture", "", "/graphic", "mcx.graphic.WebcamSavePicture",
-       My.Resources.gear2, "", False, AddressOf mcxGraphicWebcamSavePicture)
+       My.Resources.gear2, "", False, AddressOf mcxWebcamSavePicture)
 
         'PelroRix
         AddFunction("mcx.graphic.LogShow", "", "/pelrorix/log", "mcx.graphic.LogShow",
-       My.Resources.gear2, "", False, AddressOf mcxGraphicLogShow)
+       My.Resources.gear2, "", False, AddressOf mcxLogShow)
 
         ' The logging actions keep "mcx.graphic." ids although they are filed under
         ' "/pelrorix/log". Editing these strings changes what the entries are registered under.
         AddFunction("mcx.graphic.LogHide", "", "/pelrorix/log", "mcx.graphic.LogHide",
-       My.Resources.gear2, "", False, AddressOf mcxGraphicLogHide)
+       My.Resources.gear2, "", False, AddressOf mcxLogHide)
 
         AddFunction("mcx.graphic.Log", "", "/pelrorix/log", "mcx.graphic.Log",
-      My.Resources.gear2, "", False, AddressOf mcxGraphicLog)
+      My.Resources.gear2, "", False, AddressOf mcxLog)
 
         ' This is the same collection instance held in Functions, not a copy. A later InitPlugin
         ' call clears and refills what any earlier caller still holds.

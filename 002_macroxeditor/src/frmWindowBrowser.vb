@@ -8,10 +8,10 @@ Public Class frmWindowBrowser
     Private Sub frmWindowBrowser_Load(ByVal sender As System.Object, _
     ByVal e As System.EventArgs) Handles MyBase.Load
         Dim acs As New AutoCompleteStringCollection
-        MCX5.GetWindowList("")
-        For Each key In MCX5.WindowList.Keys
-            WindowListBox.Items.Add(MCX5.WindowList(key).ToString)
-            acs.Add(MCX5.WindowList(key).ToString)
+        MCX5.MCX5.GetWindowList("")
+        For Each key In MCX5.MCX5.WindowList.Keys
+            WindowListBox.Items.Add(MCX5.MCX5.WindowList(key).ToString)
+            acs.Add(MCX5.MCX5.WindowList(key).ToString)
         Next
         txtWindowTitle.AutoCompleteCustomSource = acs
     End Sub

@@ -1,0 +1,2 @@
+Public Delegate Sub CropEndEventHandler(ByVal fName As String)
+Public Delegate Sub ClickEndEventHandler()
