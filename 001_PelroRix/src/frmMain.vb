@@ -596,6 +596,8 @@ Public Class frmMain
         ' This is a relative path. It resolves under the startup folder only because Form1_Load
         ' sets the current directory there.
         Dim tmpName As String = "dev\" & F.myCode & "\"
+        ' Mono maps backslashes in absolute paths only (CreateDirectory, the zip's folder scan).
+        tmpName = Path.GetFullPath(tmpName)
         If Not Directory.Exists(tmpName) Then
             Directory.CreateDirectory(tmpName)
         End If

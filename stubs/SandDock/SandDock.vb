@@ -310,12 +310,17 @@ Namespace TD.SandDock
             Dim page As TabPage = PageOf(doc)
             If page IsNot Nothing Then
                 Dim i As Integer = Tabs.TabPages.IndexOf(page)
+                ' The tab beside it is selected first; the selected tab is not removed while others remain.
+                If Tabs.TabCount > 1 AndAlso Tabs.SelectedTab Is page Then Tabs.SelectedIndex = If(i > 0, i - 1, 1)
+                ' The form's active control leaves the tab first: Mono's TabControl fails when the tab holding it goes.
+                Dim host As Form = FindForm()
+                If host IsNot Nothing AndAlso host.ActiveControl IsNot Nothing AndAlso page.Contains(host.ActiveControl) Then host.ActiveControl = Tabs
                 Tabs.TabPages.Remove(page)
                 page.Controls.Remove(doc)
-                If Tabs.TabCount > 0 Then Tabs.SelectedIndex = Math.Min(Math.Max(0, i - 1), Tabs.TabCount - 1)
             End If
             Renumber()
-            doc.Manager.SetActive(If(Tabs.SelectedTab Is Nothing, Nothing, DirectCast(Tabs.SelectedTab.Controls(0), TabbedDocument)))
+            Dim docs As List(Of TabbedDocument) = Documents
+            doc.Manager.SetActive(If(Tabs.SelectedIndex >= 0 AndAlso Tabs.SelectedIndex < docs.Count, docs(Tabs.SelectedIndex), Nothing))
         End Sub
 
         ''' <summary>Each document's TabIndex is its place among the tabs.</summary>

@@ -1,0 +1,87 @@
+Imports System.IO
+Imports System.Reflection
+Imports macroxeditor
+
+Public Class FunctionTests
+    <Fact>
+    Public Sub EveryEntryHasADialogAndFoldersComeBeforeTheirEntries()
+        Dim seen As New HashSet(Of String) From {"/"}
+        Dim entries As Integer = 0
+        For Each itm As myFunction In New MCXeditor("en").InitPlugin()
+            Assert.Contains(itm.Folder, seen)
+            If itm.isFolder Then
+                seen.Add(itm.Key)
+            Else
+                Assert.NotNull(itm.dlg)
+                entries += 1
+            End If
+        Next
+        Assert.Equal(136, entries)
+    End Sub
+
+    <Fact>
+    Public Sub DialogsBuildTheirCodeLinesFromTheSetFields()
+        Dim target As New Form With {.Text = "Calc"}
+        target.Show()
+        Try
+            Dim listed As String() = Nothing
+            Respond(Of dialogWin)(Sub(d)
+                                      listed = DirectCast(d.pan.Controls("title"), ComboBox).Items.Cast(Of String).ToArray
+                                      d.pan.Controls("title").Text = "Calc"
+                                      d.pan.Controls("x").Text = "800"
+                                      d.pan.Controls("y").Text = "600"
+                                      d.Button1.PerformClick()
+                                  End Sub)
+            Assert.Equal("SetWindowSize(""Calc"",800,600)", MCXeditor.mcxSetWindowSize())
+            Assert.Contains("Calc", listed)
+
+            Respond(Of dialogWin)(Sub(d)
+                                      d.pan.Controls("Filter").Text = "*.txt"
+                                      DirectCast(d.pan.Controls("MultiSelect"), CheckBox).Checked = True
+                                      d.Button1.PerformClick()
+                                  End Sub)
+            Assert.Equal("ShowFileOpenDialog(Filter :=""*.txt"",MultiSelect :=True)", MCXeditor.mcxShowFileOpenDialog())
+        Finally
+            target.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TextDialogGivesTheTypingLineAndResourcesAreChosenFromTheResFolder()
+        Respond(Of frmText)(Sub(f)
+                                f.TextBox1.Text = "say ""hi"""
+                                f.Button1.PerformClick()
+                            End Sub)
+        Assert.Equal("Text(""say """"hi"""""")", MCXeditor.mcxText())
+
+        Dim dev As String = Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString)
+        Dim src As String = Path.GetTempFileName
+        Respond(Of frmRes)(Sub(r)
+                               r.AddFile(src)
+                               r.ListBox1.SelectedIndex = 0
+                               r.btnOK.PerformClick()
+                           End Sub)
+        Respond(Of dialogWin)(Sub(d) d.pan.Controls.OfType(Of Button).First.PerformClick())
+        Respond(Of dialogWin)(Sub(d) d.Button1.PerformClick())
+        Dim ed As New MCXeditor("en")
+        Assert.Equal("GetResource(""" & Path.GetFileName(src) & """)", ed.CallFunction(AddressOf MCXeditor.mcxGetResource, "", dev))
+        Assert.True(File.Exists(Path.Combine(dev, "res", Path.GetFileName(src))))
+    End Sub
+
+    <Fact>
+    Public Sub LanguageTableTranslatesKeysAndNamedControls()
+        Dim M As New mcx5.MCX5
+        M.LoadLanguage(PelroRix.My.Resources.ResourceManager, "en")
+        Assert.Equal("Do you want to save the changes to a.m5?", M.Translate("dialog_filesave", "a.m5"))
+        Assert.Equal("nokey", M.Translate("nokey", "x"))
+        Dim strip As New MenuStrip
+        Dim item As New ToolStripMenuItem("File") With {.Name = "x"}
+        item.DropDownItems.Add(New ToolStripMenuItem("?") With {.Name = "defaultfile"})
+        strip.Items.Add(item)
+        Dim f As New Form
+        f.Controls.Add(strip)
+        M.Translate(f)
+        Assert.Equal("new", item.DropDownItems(0).Text)
+        Assert.Equal("File", item.Text)
+    End Sub
+End Class
