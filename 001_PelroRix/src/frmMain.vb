@@ -445,8 +445,12 @@ Public Class frmMain
             If _L.Contains(key) Then
 
                 Dim F As frmEditor = SandDockManager1.ActiveTabbedDocument.Controls(0)
-                Dim newCode As String = McxEditor.CallFunction(_L(key).dlg, currentDevFolder, currentDevFolder)
-                AddMyCode(newCode)
+                ' Mono's TreeView raises DoubleClick again for each click made while this handler
+                ' runs (Klick waits for one), so the function runs once the double-click is done.
+                BeginInvoke(Sub()
+                                Dim newCode As String = McxEditor.CallFunction(_L(key).dlg, currentDevFolder, currentDevFolder)
+                                AddMyCode(newCode)
+                            End Sub)
 
             End If
         End If

@@ -26,6 +26,11 @@ Public Class frmCropper
         Controls.Add(PictureBox1)
     End Sub
 
+    Private Sub frmCropper_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        ' Mono's PictureBox shows no 24-bit image (the screen shot is one): it shows a 32-bit copy.
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image = New Bitmap(PictureBox1.Image)
+    End Sub
+
     Private Sub frmCropper_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Escape Then Close()
     End Sub

@@ -54,12 +54,43 @@ Namespace QWhale.Editor.TextSource
             End Set
         End Property
 
+        ''' <summary>The editor's text before each change, and the texts undone.</summary>
+        Private ReadOnly UndoStack As New Stack(Of String), RedoStack As New Stack(Of String)
+        Private LastText As String = ""
+        Private Restoring As Boolean = False
+
+        ''' <summary>Called by the editor after each change of its text.</summary>
+        Friend Sub Changed()
+            If Restoring OrElse Editor.Text = LastText Then Exit Sub
+            UndoStack.Push(LastText)
+            RedoStack.Clear()
+            LastText = Editor.Text
+        End Sub
+
+        ''' <summary>A text set as a whole starts a new history.</summary>
+        Friend Sub Reset()
+            If Restoring Then Exit Sub
+            UndoStack.Clear()
+            RedoStack.Clear()
+            LastText = Editor.Text
+        End Sub
+
+        Private Sub Restore(ByVal [from] As Stack(Of String), ByVal [to] As Stack(Of String))
+            If Editor Is Nothing OrElse [from].Count = 0 Then Exit Sub
+            [to].Push(Editor.Text)
+            Restoring = True
+            Editor.Text = [from].Pop()
+            Editor.Select(Editor.TextLength, 0)
+            Restoring = False
+            LastText = Editor.Text
+        End Sub
+
         Public Sub Undo()
-            If Editor IsNot Nothing Then Editor.Undo()
+            Restore(UndoStack, RedoStack)
         End Sub
 
         Public Sub Redo()
-            If Editor IsNot Nothing Then Editor.Redo()
+            Restore(RedoStack, UndoStack)
         End Sub
 
         Public Sub BeginUpdate()
@@ -330,6 +361,16 @@ Namespace QWhale.Editor
             End Set
         End Property
 
+        Public Overrides Property Text As String
+            Get
+                Return MyBase.Text
+            End Get
+            Set(ByVal value As String)
+                MyBase.Text = value
+                If Source IsNot Nothing Then Source.Reset()
+            End Set
+        End Property
+
         Friend ReadOnly Property TextLines As String()
             Get
                 Return MyBase.Lines
@@ -402,6 +443,7 @@ Namespace QWhale.Editor
         End Sub
 
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
+            Source.Changed()
             If Lexer IsNot Nothing Then
                 Lexer.Strings.Clear()
                 Lexer.Strings.AddRange(TextLines)
@@ -409,6 +451,24 @@ Namespace QWhale.Editor
             End If
             MyBase.OnTextChanged(e)
         End Sub
+
+        ''' <summary>A shortcut of the form's menu goes to the menu first, as the text box would otherwise take Ctrl+Z, Ctrl+H, ...</summary>
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            Dim f As Form = TryCast(TopLevelControl, Form)
+            Dim item As ToolStripMenuItem = If(f Is Nothing OrElse f.MainMenuStrip Is Nothing, Nothing, FindShortcut(f.MainMenuStrip.Items, keyData))
+            If item Is Nothing OrElse Not item.Enabled Then Return MyBase.ProcessCmdKey(msg, keyData)
+            item.PerformClick()
+            Return True
+        End Function
+
+        Private Shared Function FindShortcut(ByVal items As ToolStripItemCollection, ByVal keyData As Keys) As ToolStripMenuItem
+            For Each it As ToolStripMenuItem In items.OfType(Of ToolStripMenuItem)()
+                If it.ShortcutKeys = keyData AndAlso keyData <> Keys.None Then Return it
+                Dim found As ToolStripMenuItem = FindShortcut(it.DropDownItems, keyData)
+                If found IsNot Nothing Then Return found
+            Next
+            Return Nothing
+        End Function
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             MyBase.OnKeyDown(e)

@@ -20,6 +20,20 @@ Public Class FunctionTests
     End Sub
 
     <Fact>
+    Public Sub DoubleClickingAnEntryInsertsItsCodeLine()
+        Dim m = StartMain()
+        Try
+            m.TV1.SelectedNode = m.TV1.Nodes.Find("mcx.time.Wait", True)(0)
+            FillDialog(New Dictionary(Of String, String) From {{"value", "5"}})
+            GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(m.TV1, {EventArgs.Empty})
+            Pause(1000)
+            Assert.Equal("Wait(""5 Seconds"")", ActiveEditor(m).SEdit.Lines(0))
+        Finally
+            Quit(m)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub DialogsBuildTheirCodeLinesFromTheSetFields()
         Dim target As New Form With {.Text = "Calc"}
         target.Show()
