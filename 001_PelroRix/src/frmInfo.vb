@@ -8,10 +8,14 @@ Public Class frmInfo
         StartPosition = FormStartPosition.CenterParent
         MaximizeBox = False
         MinimizeBox = False
-        ClientSize = New Size(260, 70)
+        ClientSize = New Size(260, 100)
         Dim lbl As New Label
         lbl.Text = "PelroRix" & vbCrLf & "Version " & Application.ProductVersion
         lbl.SetBounds(12, 12, 236, 46)
-        Controls.Add(lbl)
+        Dim ok As New Button With {.Text = "OK", .DialogResult = DialogResult.OK}
+        ok.SetBounds(173, 68, 75, 24)
+        Controls.AddRange({lbl, ok})
+        AcceptButton = ok
+        CancelButton = ok
     End Sub
 End Class
