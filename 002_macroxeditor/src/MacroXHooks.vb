@@ -3,8 +3,26 @@
 ' that reach the program's windows, in Application.Run and in DoEvents loops.
 Namespace MacroX
 
-    Public Class KeyboardHook
+    ''' <summary>Joins the program's message filters on Install and leaves them on Uninstall.</summary>
+    Public MustInherit Class MessageHook
         Implements IMessageFilter
+        Private Installed As Boolean = False
+
+        Public Sub Install()
+            If Not Installed Then Application.AddMessageFilter(Me)
+            Installed = True
+        End Sub
+
+        Public Sub Uninstall()
+            If Installed Then Application.RemoveMessageFilter(Me)
+            Installed = False
+        End Sub
+
+        Public MustOverride Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+    End Class
+
+    Public Class KeyboardHook
+        Inherits MessageHook
 
         ''' <summary>Windows' virtual-key values.</summary>
         Public Enum VKeys
@@ -23,20 +41,9 @@ Namespace MacroX
 
         Public Event KeyDown(ByVal vk As VKeys)
         Public Event KeyUp(ByVal vk As VKeys)
-        Private Installed As Boolean = False
-
-        Public Sub Install()
-            If Not Installed Then Application.AddMessageFilter(Me)
-            Installed = True
-        End Sub
-
-        Public Sub Uninstall()
-            If Installed Then Application.RemoveMessageFilter(Me)
-            Installed = False
-        End Sub
 
         ''' <summary>WM_KEYDOWN/WM_SYSKEYDOWN and WM_KEYUP/WM_SYSKEYUP; the message goes on.</summary>
-        Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+        Public Overrides Function PreFilterMessage(ByRef m As Message) As Boolean
             Select Case m.Msg
                 Case &H100, &H104
                     RaiseEvent KeyDown(CType(m.WParam.ToInt32, VKeys))
@@ -48,26 +55,15 @@ Namespace MacroX
     End Class
 
     Public Class MouseHook
-        Implements IMessageFilter
+        Inherits MessageHook
 
         Public Event MouseMove()
         Public Event LeftButtonDown()
         Public Event RightButtonDown()
         Public Event MiddleButtonDown()
-        Private Installed As Boolean = False
-
-        Public Sub Install()
-            If Not Installed Then Application.AddMessageFilter(Me)
-            Installed = True
-        End Sub
-
-        Public Sub Uninstall()
-            If Installed Then Application.RemoveMessageFilter(Me)
-            Installed = False
-        End Sub
 
         ''' <summary>WM_MOUSEMOVE and the button-down messages; the message goes on.</summary>
-        Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+        Public Overrides Function PreFilterMessage(ByRef m As Message) As Boolean
             Select Case m.Msg
                 Case &H200
                     RaiseEvent MouseMove()

@@ -116,5 +116,6 @@ Module Gui
         m.Close()
         Pause(100)
         Responders.Clear()
+        Messages.Clear()
     End Sub
 End Module

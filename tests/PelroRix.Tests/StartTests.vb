@@ -18,4 +18,22 @@ Public Class StartTests
             Quit(m)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub LicenceKeyIsRefusedAndTheProgramGoesOnInDemoMode()
+        Respond(Of PelroRix.frmLic)(Sub(l)
+                                        l.txtKey.Text = "ABCD-1234"
+                                        l.btnActivate.PerformClick()
+                                    End Sub)
+        CloseMessageBox()
+        Dim m = StartMain()
+        Try
+            Assert.Equal({"The licence key was refused."}, Messages.ToArray)
+            Assert.Equal("ABCD-1234", PelroRix.lic.GetS("licence", ""))
+            Assert.False(PelroRix.lic.CheckLicence())
+        Finally
+            PelroRix.lic.SaveS("licence", "")
+            Quit(m)
+        End Try
+    End Sub
 End Class
