@@ -380,8 +380,7 @@ Namespace QWhale.Editor
         ''' <summary>The caret: X column, Y line.</summary>
         Public Property Position As Point
             Get
-                Dim line As Integer = GetLineFromCharIndex(SelectionStart)
-                Return New Point(SelectionStart - GetFirstCharIndexFromLine(line), line)
+                Return TextPoint(SelectionStart)
             End Get
             Set(ByVal value As Point)
                 Me.Select(TextIndex(value), 0)
@@ -421,9 +420,13 @@ Namespace QWhale.Editor
 
         ''' <summary>The column and line at a point of the control.</summary>
         Public Function ScreenToText(ByVal x As Integer, ByVal y As Integer) As Point
-            Dim i As Integer = GetCharIndexFromPosition(New Point(x, y))
-            Dim line As Integer = GetLineFromCharIndex(i)
-            Return New Point(i - GetFirstCharIndexFromLine(line), line)
+            Return TextPoint(GetCharIndexFromPosition(New Point(x, y)))
+        End Function
+
+        ''' <summary>The column and line of a character index.</summary>
+        Private Function TextPoint(ByVal index As Integer) As Point
+            Dim line As Integer = GetLineFromCharIndex(index)
+            Return New Point(index - GetFirstCharIndexFromLine(line), line)
         End Function
 
         ''' <summary>After the control paints its text, the lines that have a line style are drawn in its colours.</summary>

@@ -21,6 +21,7 @@ Namespace QWhale.Syntax.Parsers
             {"Sub", tkSub}, {"Function", tkFunction}, {"Class", tkClass}, {"Module", tkModule},
             {"Namespace", tkNamespace}, {"Structure", tkStructure}, {"Then", tkThen}}
 
+        Private Shared ReadOnly ParameterModifiers As String() = {"byval", "byref", "optional", "paramarray"}
         Private Shared ReadOnly Modifiers As String() = {"public", "private", "protected", "friend", "shared", "partial",
             "overrides", "overridable", "mustoverride", "notinheritable", "mustinherit", "static", "shadows", "overloads", "async"}
 
@@ -119,11 +120,11 @@ Namespace QWhale.Syntax.Parsers
 
         ''' <summary>The words of the current statement with the leading modifiers left out.</summary>
         Private Function StatementWords() As String()
-            Dim w As New List(Of String)(Words())
-            Do While w.Count > 0 AndAlso Array.IndexOf(Modifiers, w(0).ToLower) >= 0
-                w.RemoveAt(0)
-            Loop
-            Return w.ToArray
+            Return WithoutLeading(Words(), Modifiers)
+        End Function
+
+        Private Shared Function WithoutLeading(ByVal words As String(), ByVal skip As String()) As String()
+            Return words.SkipWhile(Function(w) skip.Contains(w.ToLower)).ToArray
         End Function
 
         Protected ReadOnly Property AtEnd As Boolean
@@ -219,7 +220,7 @@ Namespace QWhale.Syntax.Parsers
             Dim a As Integer = s.IndexOf("("c), b As Integer = s.LastIndexOf(")"c)
             If a >= 0 AndAlso b > a Then
                 For Each p As String In s.Substring(a + 1, b - a - 1).Split(","c)
-                    Dim w() As String = StatementWords(p)
+                    Dim w() As String = WithoutLeading(p.Split({" "c}, StringSplitOptions.RemoveEmptyEntries), ParameterModifiers)
                     If w.Length > 0 Then
                         Dim param As ISyntaxNode = New SyntaxNode(TokenPosition, p.Trim, 27)
                         param.Name = w(0)
@@ -230,14 +231,6 @@ Namespace QWhale.Syntax.Parsers
             End If
             list.Range.EndPoint = New Point(s.Length, Line)
             Return True
-        End Function
-
-        Private Function StatementWords(ByVal parameter As String) As String()
-            Dim w As New List(Of String)(parameter.Split({" "c}, StringSplitOptions.RemoveEmptyEntries))
-            Do While w.Count > 0 AndAlso {"byval", "byref", "optional", "paramarray"}.Contains(w(0).ToLower)
-                w.RemoveAt(0)
-            Loop
-            Return w.ToArray
         End Function
 
         ''' <summary>Declarations up to End tokens or the end of the text: types nest, subs and functions hold their bodies.</summary>

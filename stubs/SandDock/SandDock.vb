@@ -319,8 +319,7 @@ Namespace TD.SandDock
                 page.Controls.Remove(doc)
             End If
             Renumber()
-            Dim docs As List(Of TabbedDocument) = Documents
-            doc.Manager.SetActive(If(Tabs.SelectedIndex >= 0 AndAlso Tabs.SelectedIndex < docs.Count, docs(Tabs.SelectedIndex), Nothing))
+            doc.Manager.SetActive(SelectedDocument)
         End Sub
 
         ''' <summary>Each document's TabIndex is its place among the tabs.</summary>
@@ -332,10 +331,18 @@ Namespace TD.SandDock
         End Sub
 
         Private Sub Tabs_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Tabs.SelectedIndexChanged
-            If Tabs.SelectedTab Is Nothing OrElse Tabs.SelectedTab.Controls.Count = 0 Then Exit Sub
-            Dim doc As TabbedDocument = DirectCast(Tabs.SelectedTab.Controls(0), TabbedDocument)
-            doc.Manager.SetActive(doc)
+            Dim doc As TabbedDocument = SelectedDocument
+            If doc IsNot Nothing Then doc.Manager.SetActive(doc)
         End Sub
+
+        ''' <summary>The document of the selected tab, or Nothing.</summary>
+        Private ReadOnly Property SelectedDocument As TabbedDocument
+            Get
+                Dim docs As List(Of TabbedDocument) = Documents
+                If Tabs.SelectedIndex < 0 OrElse Tabs.SelectedIndex >= docs.Count Then Return Nothing
+                Return docs(Tabs.SelectedIndex)
+            End Get
+        End Property
     End Class
 
     ''' <summary>
