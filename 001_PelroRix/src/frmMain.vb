@@ -188,7 +188,8 @@ Public Class frmMain
                 If Not ClosedNormal Then
                     e.Cancel = True
                     isLoading = False
-                    Exit While
+                    LoadSubList()
+                    Exit Sub
                 End If
             End While
             CleanDevFolder()
@@ -1417,7 +1418,7 @@ Public Class frmMain
 
         Dim devPath As String = Application.StartupPath & "\dev\" & F.myCode & "\"
         If Directory.Exists(devPath) Then
-            Directory.Delete(devPath)
+            Directory.Delete(devPath, True)
         End If
 
         Dim di As IO.DirectoryInfo = IO.Directory.CreateDirectory(devPath)

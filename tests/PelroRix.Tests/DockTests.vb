@@ -25,6 +25,27 @@ Public Class DockTests
     End Sub
 
     <Fact>
+    Public Sub ExitCancelledLeavesTheOpenTabItsFilesAndSubs()
+        Dim m = StartMain()
+        Try
+            Dim F = ActiveEditor(m)
+            F.SEdit.Text = "x = 1"
+            F.AddNewSub("Extra", "sub", "", "")
+            Dim kept As String = m.currentDevFolder & "\res\kept.png"
+            IO.Directory.CreateDirectory(m.currentDevFolder & "\res")
+            IO.File.WriteAllText(kept, "")
+            m.NewFile()
+            Respond(Of PelroRix.frmMsgBox)(Sub(b) b.btnCancel.PerformClick())
+            m.Close()
+            Assert.True(m.Visible)
+            Assert.True(IO.File.Exists(kept))
+            Assert.Contains("Extra", m.SubList.Items.Cast(Of String))
+        Finally
+            Quit(m)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SwitchingTabsSwitchesTheSubList()
         Dim m = StartMain()
         Try

@@ -31,7 +31,8 @@ Public Class DocumentTests
             System.IO.File.WriteAllText(Path.Combine(folder, "main.vb"), "Beep()")
             Dim z As New FastZip With {.Password = "test"}
             z.CreateZip(plain, folder, False, "")
-            m.NewFile()
+            ' An emptied tab is reused, though its working folder still holds the files opened into it.
+            G.SEdit.Text = ""
             m.OpenMacroForm(plain)
             Assert.Equal("Beep()", ActiveEditor(m).SEdit.Text)
         Finally
