@@ -385,6 +385,8 @@ Public Class frmMain
 
             Dim fName As String = McxEditor.ScreenCropper(Me.currentDevFolder)
 
+            ' A cancelled crop never reaches CropEnd, so its handler may still be attached.
+            RemoveHandler McxEditor.CropEnd, AddressOf CropEnd
             AddHandler McxEditor.CropEnd, AddressOf CropEnd
 
         End If
@@ -573,6 +575,7 @@ Public Class frmMain
         SaveFile.DefaultExt = "*.exe"
 
         If SaveFile.ShowDialog = Windows.Forms.DialogResult.OK Then
+            F.GotoSub(SubList.Text)
             CreateEXE(SaveFile.FileName)
             Return True
         Else

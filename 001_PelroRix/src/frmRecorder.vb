@@ -20,6 +20,8 @@ Public Class frmRecorder
         ClientSize = New Size(160, 40)
         btnStop.Text = "Stop"
         btnStop.SetBounds(8, 8, 144, 24)
+        ' Stop does not take the keyboard, so Space and Enter are recorded instead of pressing it.
+        btnStop.TabStop = False
         Controls.Add(btnStop)
     End Sub
 
@@ -31,6 +33,8 @@ Public Class frmRecorder
     Private Sub frmRecorder_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         MHook.Uninstall()
         KHook.Uninstall()
+        ' AddMyCode ends the inserted code with its own line break.
+        ReturnAction = ReturnAction.TrimEnd(ControlChars.Cr, ControlChars.Lf)
     End Sub
 
     Private Sub btnStop_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnStop.Click

@@ -44,19 +44,30 @@ Namespace mcx5
             Next
         End Sub
 
-        ''' <summary>Starts a program, document or URL; waits for it when WaitForExit is set.</summary>
+        ''' <summary>
+        ''' Starts a program, document or URL; waits for it when WaitForExit is set. What shell
+        ''' execute cannot start (Mono finds no program for a URL) goes to the system's opener, xdg-open.
+        ''' </summary>
         Public Shared Function Run(ByVal File As String, Optional ByVal Parameter As String = "", Optional ByVal WorkingDirectory As String = "", Optional ByVal Verb As String = "", Optional ByVal WaitForExit As Boolean = False) As Boolean
+            Dim si As New ProcessStartInfo(File, Parameter)
+            si.UseShellExecute = True
+            si.WorkingDirectory = WorkingDirectory
+            si.Verb = Verb
             Try
-                Dim si As New ProcessStartInfo(File, Parameter)
-                si.UseShellExecute = True
-                si.WorkingDirectory = WorkingDirectory
-                si.Verb = Verb
-                Dim p As Process = Process.Start(si)
-                If WaitForExit AndAlso p IsNot Nothing Then p.WaitForExit()
-                Return True
+                Return Start(si, WaitForExit)
             Catch ex As Exception
-                Return False
+                Try
+                    Return Start(New ProcessStartInfo("xdg-open", """" & File & """") With {.UseShellExecute = False, .WorkingDirectory = WorkingDirectory}, WaitForExit)
+                Catch ex2 As Exception
+                    Return False
+                End Try
             End Try
+        End Function
+
+        Private Shared Function Start(ByVal si As ProcessStartInfo, ByVal WaitForExit As Boolean) As Boolean
+            Dim p As Process = Process.Start(si)
+            If WaitForExit AndAlso p IsNot Nothing Then p.WaitForExit()
+            Return True
         End Function
 
         ''' <summary>

@@ -87,6 +87,26 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub CreateExeMenuBuildsTheMainTheEditorShows()
+        Dim m = StartMain()
+        Try
+            PelroRix.lic.isFull = True
+            Dim log As String = Path.GetTempFileName, exe As String = Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString & ".exe")
+            ActiveEditor(m).SEdit.Text = Code(log)
+            Respond(Of Form)(Sub(d)
+                                 d.ActiveControl.Text = exe
+                                 DirectCast(d.AcceptButton, Button).PerformClick()
+                             End Sub)
+            m.EXEErsrellenToolStripMenuItem.PerformClick()
+            Assert.True(RunExe(exe, "").WaitForExit(30000))
+            Assert.Equal("ran", File.ReadAllText(log))
+        Finally
+            PelroRix.lic.isFull = False
+            Quit(m)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CompileErrorIsListedAtTheUsersLine()
         Dim m = StartMain()
         Try
@@ -110,6 +130,16 @@ Public Class RunTests
         Application.FilterMessage(m)
     End Sub
 
+    ''' <summary>Posts a key's down and up messages to the window that has the keyboard focus, as X key events arrive.</summary>
+    Private Sub PressKey(ByVal k As Keys)
+        Dim xplat As Type = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUI")
+        Dim focus As Object = xplat.GetMethod("GetFocus", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
+        Dim post As MethodInfo = xplat.GetMethods(BindingFlags.NonPublic Or BindingFlags.Static).First(Function(x) x.Name = "PostMessage" And x.GetParameters.Length = 4)
+        For Each msg As Integer In {&H100, &H101}
+            post.Invoke(Nothing, {focus, [Enum].ToObject(post.GetParameters(1).ParameterType, msg), New IntPtr(k), IntPtr.Zero})
+        Next
+    End Sub
+
     <Fact>
     Public Sub CaptureKeysRecordAndCropInsertTheirLines()
         Dim m = StartMain()
@@ -120,16 +150,25 @@ Public Class RunTests
             GetType(Form).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(m, {New KeyEventArgs(Keys.F2)})
             Assert.Equal("ClickL(31,42)", F.SEdit.Lines(0))
 
+            Dim recording As Boolean = False
             Respond(Of PelroRix.frmRecorder)(Sub(r)
                                                  Send(&H204, 0)
                                                  Send(&H101, Keys.A)
+                                                 PressKey(Keys.Space)
+                                                 PressKey(Keys.Enter)
+                                                 Pause(300)
+                                                 recording = r.Visible
                                                  r.btnStop.PerformClick()
                                              End Sub)
             m.ToolStripButton5.PerformClick()
-            Assert.Equal({"ClickL(31,42)", "ClickR(31,42)", "Key(""A"")"}, F.SEdit.Text.Split(CChar(vbLf)).Take(3).ToArray)
+            Assert.True(recording)
+            Assert.Equal("ClickL(31,42)|ClickR(31,42)|Key(""A"")|Key(""SPACE"")|Key(""RETURN"")|", F.SEdit.Text.Replace(vbLf, "|"))
 
             m.KHookKeyDown(KeyboardHook.VKeys.CONTROL)
             m.KHookKeyDown(KeyboardHook.VKeys.MENU)
+            m.KHookKeyUp(KeyboardHook.VKeys.F12)
+            ' A capture cancelled with Escape: the next one still inserts a single line.
+            Application.OpenForms.OfType(Of macroxeditor.frmCropper).Last.Close()
             m.KHookKeyUp(KeyboardHook.VKeys.F12)
             Dim cropper = Application.OpenForms.OfType(Of macroxeditor.frmCropper).Last
             For Each e In {"OnMouseDown", "OnMouseMove", "OnMouseUp"}
@@ -137,7 +176,7 @@ Public Class RunTests
                 GetType(Control).GetMethod(e, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(cropper.PictureBox1, {New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0)})
             Next
             Pause(100)
-            Dim line As String = F.SEdit.Text.Split(CChar(vbLf)).First(Function(l) l.StartsWith("ClickPicture("))
+            Dim line As String = F.SEdit.Text.Split(CChar(vbLf)).Single(Function(l) l.StartsWith("ClickPicture("))
             Dim png As String = Path.Combine(m.currentDevFolder & "\res", line.Split(""""c)(1))
             Using img As Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(png)))
                 Assert.Equal(New Size(20, 10), img.Size)
