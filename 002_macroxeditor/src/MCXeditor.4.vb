@@ -570,6 +570,7 @@ Partial Public Class MCXeditor
         Dim dialog As New dialogWin
         dialog.myFunction = "GetWindowSize"
         dialog.SetTitle("Get the size of a window")
+        dialog.AddTXT("var", "Variable", "size")
         dialog.AddWindowList("title", "Window title")
 
         If dialog.ShowDialog() = Windows.Forms.DialogResult.OK Then

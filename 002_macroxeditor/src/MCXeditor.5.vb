@@ -66,6 +66,7 @@ Partial Public Class MCXeditor
         db.myFunction = "GetWindowTitle"
 
         db.SetTitle("Get the title of a window")
+        db.AddTXT("var", "Variable", "title")
         db.AddWindowList("title", "Partial title", "")
 
 

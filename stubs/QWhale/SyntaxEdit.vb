@@ -377,6 +377,21 @@ Namespace QWhale.Editor
             End Get
         End Property
 
+        ''' <summary>The first character index of a line of the text; RichTextBox's own counts the lines word wrap makes.</summary>
+        Public Shadows Function GetFirstCharIndexFromLine(ByVal line As Integer) As Integer
+            Dim t As String = Text, i As Integer = 0
+            For n As Integer = 1 To line
+                i = t.IndexOf(ControlChars.Lf, i) + 1
+            Next
+            Return i
+        End Function
+
+        ''' <summary>The line of the text that holds a character index, wrapped or not.</summary>
+        Public Shadows Function GetLineFromCharIndex(ByVal index As Integer) As Integer
+            Dim t As String = Text
+            Return t.Substring(0, Math.Min(Math.Max(index, 0), t.Length)).Count(Function(c) c = ControlChars.Lf)
+        End Function
+
         ''' <summary>The caret: X column, Y line.</summary>
         Public Property Position As Point
             Get

@@ -54,12 +54,13 @@ Public Class EditorTests
         Dim m = StartMain()
         Try
             Dim F = ActiveEditor(m)
-            F.SEdit.Text = "Wait"
-            F.SEdit.Position = New Point(4, 0)
+            ' Below a line that word wrap splits, lines and columns are still the text's own.
+            F.SEdit.Text = String.Join(" ", Enumerable.Repeat("abcdefghij", 40)) & vbLf & "Wait"
+            F.SEdit.Position = New Point(4, 1)
             FillDialog(New Dictionary(Of String, String) From {{"value", "2"}})
             GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F.SEdit, {New KeyEventArgs(Keys.Enter)})
             Pause(1000)
-            Assert.Equal("Wait(""2 Seconds"")", F.SEdit.Lines(0))
+            Assert.Equal("Wait(""2 Seconds"")", F.SEdit.Lines(1))
         Finally
             Quit(m)
         End Try

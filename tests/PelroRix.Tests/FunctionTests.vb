@@ -23,11 +23,14 @@ Public Class FunctionTests
     Public Sub DoubleClickingAnEntryInsertsItsCodeLine()
         Dim m = StartMain()
         Try
+            Dim longLine As String = String.Join(" ", Enumerable.Repeat("abcdefghij", 40))
+            ActiveEditor(m).SEdit.Text = longLine
+            ActiveEditor(m).SEdit.Select(longLine.Length, 0)
             m.TV1.SelectedNode = m.TV1.Nodes.Find("mcx.time.Wait", True)(0)
             FillDialog(New Dictionary(Of String, String) From {{"value", "5"}})
             GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(m.TV1, {EventArgs.Empty})
             Pause(1000)
-            Assert.Equal("Wait(""5 Seconds"")", ActiveEditor(m).SEdit.Lines(0))
+            Assert.Equal({longLine, "Wait(""5 Seconds"")", ""}, ActiveEditor(m).SEdit.Text.Split(CChar(vbLf)))
         Finally
             Quit(m)
         End Try
@@ -48,6 +51,10 @@ Public Class FunctionTests
                                   End Sub)
             Assert.Equal("SetWindowSize(""Calc"",800,600)", MCXeditor.mcxSetWindowSize())
             Assert.Contains("Calc", listed)
+            FillDialog(New Dictionary(Of String, String) From {{"title", "Calc"}})
+            Assert.Equal("size = GetWindowSize(""Calc"")", MCXeditor.mcxGetWindowSize())
+            FillDialog(New Dictionary(Of String, String) From {{"title", "Calc"}})
+            Assert.Equal("WindowTitle = GetWindowTitle(""Calc"")", MCXeditor.mcxGetWindowTitle())
 
             Respond(Of dialogWin)(Sub(d)
                                       d.pan.Controls("Filter").Text = "*.txt"
