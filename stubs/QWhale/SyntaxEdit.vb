@@ -499,13 +499,14 @@ Namespace QWhale.Editor
             Loop
             If start = before.Length Then Exit Sub
             ' The key is held back and applied after the handlers, unless one of them replaced the word.
+            ' The caret is then put after it: where the line wraps, Mono's SelectedText leaves it in front.
             e.SuppressKeyPress = True
             Dim key As String = If(e.KeyCode = Keys.Space, " ", vbLf)
             Dim word As String = before.Substring(start)
             BeginInvoke(New MethodInvoker(Sub()
-                                              Dim old As String = Text
+                                              Dim old As String = Text, at As Integer = SelectionStart
                                               RaiseEvent WordSpell(Me, New TextSource.WordSpellEventArgs(word))
-                                              If Text = old Then SelectedText = key
+                                              If Text = old Then SelectedText = key : Me.Select(at + 1, 0)
                                               Focus()
                                           End Sub))
         End Sub
