@@ -68,6 +68,52 @@ Public Class FunctionTests
     End Sub
 
     <Fact>
+    Public Sub KeyDialogTakesTheKeyPressedOnTheDisplay()
+        Respond(Of frmKey)(Sub(f)
+                               Pause(200)
+                               PressOnDisplay(&H61)
+                               ' Without the key the dialog would wait for ever: it is closed after a while.
+                               Dim giveUp As New Timer With {.Interval = 3000}
+                               AddHandler giveUp.Tick, Sub()
+                                                           giveUp.Stop()
+                                                           If f.Visible Then f.Close()
+                                                       End Sub
+                               giveUp.Start()
+                           End Sub)
+        Assert.Equal("Key(""A"")", MCXeditor.mcxKey())
+    End Sub
+
+    <Fact>
+    Public Sub CurColorWaitTakesThePointAndColourOnTheScreen()
+        Dim corner As Point = Screen.PrimaryScreen.Bounds.Location + Screen.PrimaryScreen.Bounds.Size - New Size(60, 60)
+        Dim blue As New Form With {.FormBorderStyle = FormBorderStyle.None, .StartPosition = FormStartPosition.Manual,
+                                   .Location = corner, .Size = New Size(60, 60), .BackColor = Color.FromArgb(0, 84, 227)}
+        blue.Show()
+        Pause()
+        Try
+            Respond(Of frmCurColor)(Sub(f)
+                                        Try
+                                            ' Where the hand is dragged to, a tick of the dialog's timer reads the point and its colour.
+                                            Cursor.Position = corner + New Size(20, 20)
+                                            GetType(Timer).GetMethod("OnTick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.Timer1, {EventArgs.Empty})
+                                            f.Button1.PerformClick()
+                                        Finally
+                                            If f.Visible Then f.Close()
+                                        End Try
+                                    End Sub)
+            Assert.Equal($"CurColorWait({corner.X + 20},{corner.Y + 20},14898176)", MCXeditor.mcxCurColorWait())
+        Finally
+            blue.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ServiceStartListsTheMachinesServicesByDisplayName()
+        FillDialog(New Dictionary(Of String, String) From {{"service", "CUPS Printing spooler and server"}})
+        Assert.Equal("ServiceStart(""cups"") 'CUPS Printing spooler and server", MCXeditor.mcxServiceStart())
+    End Sub
+
+    <Fact>
     Public Sub TextDialogGivesTheTypingLineAndResourcesAreChosenFromTheResFolder()
         Respond(Of frmText)(Sub(f)
                                 f.TextBox1.Text = "say ""hi"""
@@ -104,5 +150,19 @@ Public Class FunctionTests
         M.Translate(f)
         Assert.Equal("new", item.DropDownItems(0).Text)
         Assert.Equal("File", item.Text)
+    End Sub
+
+    Private Declare Function XOpenDisplay Lib "libX11.so.6" (ByVal name As IntPtr) As IntPtr
+    Private Declare Function XKeysymToKeycode Lib "libX11.so.6" (ByVal display As IntPtr, ByVal keysym As IntPtr) As Byte
+    Private Declare Function XTestFakeKeyEvent Lib "libXtst.so.6" (ByVal display As IntPtr, ByVal keycode As UInteger, ByVal isPress As Boolean, ByVal delay As IntPtr) As Integer
+    Private Declare Function XCloseDisplay Lib "libX11.so.6" (ByVal display As IntPtr) As Integer
+
+    ''' <summary>Presses and releases a key on the X display, as the keyboard does.</summary>
+    Private Shared Sub PressOnDisplay(ByVal keysym As Integer)
+        Dim display As IntPtr = XOpenDisplay(IntPtr.Zero)
+        Dim code As Byte = XKeysymToKeycode(display, New IntPtr(keysym))
+        XTestFakeKeyEvent(display, code, True, IntPtr.Zero)
+        XTestFakeKeyEvent(display, code, False, IntPtr.Zero)
+        XCloseDisplay(display)
     End Sub
 End Class
