@@ -67,6 +67,7 @@ Public Class frmMouse
         AddHandler mHook.LeftButtonDown, AddressOf ClickL
         AddHandler mHook.MiddleButtonDown, AddressOf ClickM
         AddHandler mHook.RightButtonDown, AddressOf ClickR
+        AddHandler kHook.KeyDown, AddressOf kPressed
 
     End Sub
 

@@ -120,6 +120,10 @@ Public Class frmWebBrowser
 
     End Sub
 
+    Private Sub frmWebBrowser_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ReturnValue = txtSrc.Text
+    End Sub
+
     Private Sub W1_Navigating(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserNavigatingEventArgs) Handles W1.Navigating
 
     End Sub

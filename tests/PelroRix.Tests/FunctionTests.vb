@@ -151,18 +151,4 @@ Public Class FunctionTests
         Assert.Equal("new", item.DropDownItems(0).Text)
         Assert.Equal("File", item.Text)
     End Sub
-
-    Private Declare Function XOpenDisplay Lib "libX11.so.6" (ByVal name As IntPtr) As IntPtr
-    Private Declare Function XKeysymToKeycode Lib "libX11.so.6" (ByVal display As IntPtr, ByVal keysym As IntPtr) As Byte
-    Private Declare Function XTestFakeKeyEvent Lib "libXtst.so.6" (ByVal display As IntPtr, ByVal keycode As UInteger, ByVal isPress As Boolean, ByVal delay As IntPtr) As Integer
-    Private Declare Function XCloseDisplay Lib "libX11.so.6" (ByVal display As IntPtr) As Integer
-
-    ''' <summary>Presses and releases a key on the X display, as the keyboard does.</summary>
-    Private Shared Sub PressOnDisplay(ByVal keysym As Integer)
-        Dim display As IntPtr = XOpenDisplay(IntPtr.Zero)
-        Dim code As Byte = XKeysymToKeycode(display, New IntPtr(keysym))
-        XTestFakeKeyEvent(display, code, True, IntPtr.Zero)
-        XTestFakeKeyEvent(display, code, False, IntPtr.Zero)
-        XCloseDisplay(display)
-    End Sub
 End Class

@@ -118,4 +118,26 @@ Module Gui
         Responders.Clear()
         Messages.Clear()
     End Sub
+
+    Private Declare Function XOpenDisplay Lib "libX11.so.6" (ByVal name As IntPtr) As IntPtr
+    Private Declare Function XKeysymToKeycode Lib "libX11.so.6" (ByVal display As IntPtr, ByVal keysym As IntPtr) As Byte
+    Private Declare Function XTestFakeKeyEvent Lib "libXtst.so.6" (ByVal display As IntPtr, ByVal keycode As UInteger, ByVal isPress As Boolean, ByVal delay As IntPtr) As Integer
+    Private Declare Function XTestFakeButtonEvent Lib "libXtst.so.6" (ByVal display As IntPtr, ByVal button As UInteger, ByVal isPress As Boolean, ByVal delay As IntPtr) As Integer
+    Private Declare Function XCloseDisplay Lib "libX11.so.6" (ByVal display As IntPtr) As Integer
+
+    ''' <summary>Presses and releases a key on the X display, as the keyboard does.</summary>
+    Public Sub PressOnDisplay(ByVal keysym As Integer)
+        Dim display As IntPtr = XOpenDisplay(IntPtr.Zero)
+        Dim code As Byte = XKeysymToKeycode(display, New IntPtr(keysym))
+        XTestFakeKeyEvent(display, code, True, IntPtr.Zero)
+        XTestFakeKeyEvent(display, code, False, IntPtr.Zero)
+        XCloseDisplay(display)
+    End Sub
+
+    ''' <summary>Presses or releases a mouse button (1 left, 2 middle, 3 right) on the X display, where the pointer is.</summary>
+    Public Sub ButtonOnDisplay(ByVal button As Integer, ByVal press As Boolean)
+        Dim display As IntPtr = XOpenDisplay(IntPtr.Zero)
+        XTestFakeButtonEvent(display, CUInt(button), press, IntPtr.Zero)
+        XCloseDisplay(display)
+    End Sub
 End Module
