@@ -31,13 +31,14 @@ Public Class LibraryTests
 
     <Fact>
     Public Sub MouseDialogRecordsTheButtonsAndShiftOverAnotherWindow()
-        Dim target As New Form With {.Text = "Calc", .StartPosition = FormStartPosition.Manual, .Location = New Point(100, 100), .Size = New Size(300, 200)}
+        ' The dialog opens at a cascading point on the screen's diagonal: the other window is clear of it.
+        Dim target As New Form With {.Text = "Calc", .StartPosition = FormStartPosition.Manual, .Location = New Point(1000, 50), .Size = New Size(250, 200)}
         target.Show()
         Try
             Dim mouse As New frmMouse
             Respond(Of frmMouse)(Sub(f)
                                      f.CheckBox1.Checked = True
-                                     Cursor.Position = New Point(200, 150)
+                                     Cursor.Position = New Point(1100, 150)
                                      Pause(200)
                                      For Each button As Integer In {1, 3, 2}
                                          ButtonOnDisplay(button, True)
@@ -49,7 +50,7 @@ Public Class LibraryTests
                                      f.Button1.PerformClick()
                                  End Sub)
             mouse.ShowDialog()
-            Assert.Equal(String.Concat({"ClickL", "ClickR", "ClickM", "ClickL"}.Select(Function(fn) fn & "(200,150)" & vbCrLf)), mouse.ReturnValue)
+            Assert.Equal(String.Concat({"ClickL", "ClickR", "ClickM", "ClickL"}.Select(Function(fn) fn & "(1100,150)" & vbCrLf)), mouse.ReturnValue)
         Finally
             target.Close()
         End Try
