@@ -53,7 +53,7 @@ Public Class frmEditor
     Shared Sub Raise(ByVal [event] As [Delegate], ByVal data As Object())
         If [event] IsNot Nothing Then
             For Each target In [event].GetInvocationList()
-                Dim syncInvoke = CType(target.Target, ISynchronizeInvoke)
+                Dim syncInvoke = TryCast(target.Target, ISynchronizeInvoke)
 
                 ' Targets that need marshalling get BeginInvoke, which returns without waiting.
                 ' All other targets run synchronously on the calling thread.
@@ -99,6 +99,7 @@ Public Class frmEditor
         If File.Exists(SubFname) Then
             File.Delete(SubFname)
         End If
+        Return True
 
     End Function
     Public Function AddNewSub(ByVal Name As String, ByVal Type As String, ByVal Parameter As String, ByVal ReturnType As String, _
@@ -132,10 +133,14 @@ Public Class frmEditor
     End Function
     Public Sub PreSave()
 
-        ' This stores the editor text and makes Main current without changing what SEdit shows.
+        ' This stores the editor text and makes Main current, and SEdit shows Main's text, so a
+        ' later switch or save stores it back into Main.
         myCurrentCode.Code = SEdit.Text
         Dim m = From itm In myCodes Where itm.Name = "Main" Select itm
         myCurrentCode = m(0)
+        IgnoreChange = True
+        SEdit.Text = myCurrentCode.Code
+        IgnoreChange = False
     End Sub
     Public Sub GotoSub(ByVal subName As String)
         ' The editor text is saved into the current entry before switching, so edits are kept.
@@ -252,7 +257,7 @@ Public Class frmEditor
 
             End If
         Catch ex As Exception
-
+            MsgBox(ex.GetBaseException.Message)
 
         Finally
             ' ThreadWorking is cleared even when compiling or the script throws, so the wait loop
@@ -296,14 +301,15 @@ Public Class frmEditor
 
         ThreadWorking = True
 
-        Dim TH As New Thread(AddressOf ThreadWorker)
-        TH.SetApartmentState(ApartmentState.STA)
-        TH.Start()
-
+        ' The old errors are cleared before the worker starts, which may set fresh ones.
         If Not (Me.CErrors Is Nothing) Then
             Me.CErrors.Clear()
 
         End If
+        Dim TH As New Thread(AddressOf ThreadWorker)
+        TH.SetApartmentState(ApartmentState.STA)
+        TH.Start()
+
         Me.Loglist.Items.Clear()
         Me.LogListMeta.Clear()
         ' The loop pumps messages with DoEvents so the form keeps repainting while the script

@@ -858,6 +858,8 @@ Public Class frmMain
             F.SeditEnabled = True
             F.isRunning = False
             CheckCurrentRuning()
+            ' No process started, so there is no exit to wait for.
+            Exit Sub
         End Try
 
 

@@ -79,6 +79,11 @@ Public Class DocumentTests
         Assert.Equal("main text", F.SEdit.Text)
         F.GotoSub("Other")
         Assert.Equal("other text", F.SEdit.Text)
+        ' PreSave makes Main current and shows it, so the next switch keeps Main's text.
+        F.PreSave()
+        F.GotoSub("Other")
+        F.GotoSub("Main")
+        Assert.Equal("main text", F.SEdit.Text)
         F.DeleteSub("Other")
         Assert.Equal({"Main"}, F.myCodes.Select(Function(c) c.Name).ToArray)
         Assert.Equal("main text", F.SEdit.Text)

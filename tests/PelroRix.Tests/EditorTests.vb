@@ -33,6 +33,13 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub RaiseInvokesAHandlerOnAnObjectThatIsNoControl()
+        Dim got As New List(Of Object)
+        PelroRix.frmEditor.Raise(New Action(Of Object)(AddressOf got.Add), {"x"})
+        Assert.Equal({"x"}, got)
+    End Sub
+
+    <Fact>
     Public Sub AddMyCodeOpensALineBelowAndEditLineCodeReplacesTheCaretLine()
         Dim m = StartMain()
         Try
