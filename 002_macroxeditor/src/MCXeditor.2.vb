@@ -446,6 +446,10 @@ Partial Public Class MCXeditor
         ' Uninstall Mouse / Keyboard
         MHook.Uninstall()
         KHook.Uninstall()
+        RemoveHandler MHook.LeftButtonDown, AddressOf ClickEnd_LEFT
+        RemoveHandler MHook.RightButtonDown, AddressOf ClickEnd_RIGHT
+        RemoveHandler MHook.MiddleButtonDown, AddressOf ClickEnd_MIDDLE
+        RemoveHandler KHook.KeyUp, AddressOf ClickEnd_KEYBOARD
     End Sub
 
     Public Shared Function mcxMouseWheel() As String

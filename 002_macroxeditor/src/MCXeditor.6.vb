@@ -520,20 +520,23 @@ Partial Public Class MCXeditor
         ' ShowDialog blocks until the user closes the form, so the next line runs only after input
         ' is finished.
         frm.ShowDialog()
-        ' A form shown with ShowDialog is hidden rather than disposed when closed, so its
-        ' properties can still be read here.
+        ' A form shown with ShowDialog is hidden rather than disposed when closed; it is disposed
+        ' here, and its ReturnValue field can still be read.
+        frm.Dispose()
         Return frm.ReturnValue
     End Function
     Public Shared Function mcxKey() As String
         Dim frm As New frmKey
         ' Modal, like the browser dialog: ReturnValue is read only after the form closes.
         frm.ShowDialog()
+        frm.Dispose()
         Return frm.ReturnValue
     End Function
     Public Shared Function mcxText() As String
         Dim frm As New frmText
         ' Modal, like the browser dialog: ReturnValue is read only after the form closes.
         frm.ShowDialog()
+        frm.Dispose()
         Return frm.ReturnValue
     End Function
     ''' <summary>
@@ -546,6 +549,7 @@ Partial Public Class MCXeditor
         ' paints.
         frm.TextBox1.Text = inp
         frm.ShowDialog()
+        frm.Dispose()
         ' The result is read from the shared modMcx.RET field, not from the form. The value is
         ' whatever RET holds once the dialog has closed, and it stays there after this call
         ' returns.

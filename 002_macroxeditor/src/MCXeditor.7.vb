@@ -51,16 +51,16 @@ Public Shared Function CaptureAll() As Bitmap
         Dim screenSize As Rectangle = My.Computer.Screen.Bounds
         Dim minLeftCoordinate As Integer = 0
         Dim minTopCoordinate As Integer = 0
-        If Screen.AllScreens.Length > 1 Then
-            ' More than one screen, so include the second screen's bounds
-            With Screen.AllScreens(1)
+        For Each sc As Screen In Screen.AllScreens
+            ' Include every screen's bounds
+            With sc
                 ' Determine if we have a new minima or maxima in any direction
                 screenSize = Rectangle.Union(screenSize, .Bounds)
                 If .Bounds.Left < minLeftCoordinate Then minLeftCoordinate = .Bounds.Left
                 If .Bounds.Top < minTopCoordinate Then minTopCoordinate = .Bounds.Top
                 If .Bounds.Left < 0 Then minLeftCoordinate = .Bounds.Left
             End With
-        End If
+        Next
 
         ' Create the target bitmap where the scren shot will be copied
         Dim bmp As Bitmap = New Bitmap(screenSize.Width, screenSize.Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
@@ -92,11 +92,12 @@ Public Shared Function CaptureAll() As Bitmap
             Dim frm As New frmCropper()
 
             frm.myResFolder = DevFolder & "\res\"
-            frm.Location = New System.Drawing.Point(sc.WorkingArea.X, sc.WorkingArea.Y)
+            frm.Location = New System.Drawing.Point(sc.Bounds.X, sc.Bounds.Y)
             frm.Width = sc.Bounds.Width
             frm.Height = sc.Bounds.Height
 
-            Dim rr As New Rectangle(sc.WorkingArea.X, sc.WorkingArea.Y, sc.Bounds.Width, sc.Bounds.Height)
+            ' The shot starts at the lowest screen coordinates (see CaptureAll), which become its 0,0.
+            Dim rr As New Rectangle(sc.Bounds.X - Screen.AllScreens.Min(Function(s) s.Bounds.X), sc.Bounds.Y - Screen.AllScreens.Min(Function(s) s.Bounds.Y), sc.Bounds.Width, sc.Bounds.Height)
 
             Dim bnew As Bitmap = imgAll.Clone(rr, System.Drawing.Imaging.PixelFormat.Undefined)
 
@@ -107,6 +108,7 @@ Public Shared Function CaptureAll() As Bitmap
 
             frm.Show()
         Next
+        imgAll.Dispose()
 
     End Function
 

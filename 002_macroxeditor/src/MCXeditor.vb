@@ -222,7 +222,7 @@ Partial Public Class MCXeditor
 
             For i As Integer = 0 To Zeilen.Count - 1
 
-                mcxBrowserSource1 += Chr(34) & Zeilen(i) & Chr(34)
+                mcxBrowserSource1 += Chr(34) & Zeilen(i).Replace("""", """""") & Chr(34)
 
                 If i <> Zeilen.Count - 1 Then mcxBrowserSource1 += " & vbCr &"
 
@@ -245,7 +245,7 @@ Partial Public Class MCXeditor
 
             Dim P As Panel = d.GetPanel()
             mcxBrowserSetValue = ""
-            mcxBrowserSetValue += "BrowserSetValue(" & Chr(34) & GetControl(P, "frm").text & Chr(34) & ", " & Chr(34) & GetControl(P, "val").text & Chr(34) & ")"
+            mcxBrowserSetValue += "BrowserSetValue(" & Chr(34) & GetControl(P, "frm").text.Replace("""", """""") & Chr(34) & ", " & Chr(34) & GetControl(P, "val").text.Replace("""", """""") & Chr(34) & ")"
 
         End If
     End Function
@@ -297,10 +297,12 @@ Partial Public Class MCXeditor
             Dim Width As String = GetControl(P, "width").text
             Dim Height As String = GetControl(P, "height").text
 
-            ' Width and Height are written as a pair, and only the Width field decides whether the
-            ' pair appears.
+            ' Width and Height are each written only when their field is set.
             If Width <> "" Then
-                mcxBrowserScreenshot += ", Width := " & Width & ", Height := " & Height
+                mcxBrowserScreenshot += ", Width := " & Width
+            End If
+            If Height <> "" Then
+                mcxBrowserScreenshot += ", Height := " & Height
             End If
 
             mcxBrowserScreenshot += ")"
@@ -494,7 +496,7 @@ Partial Public Class MCXeditor
             ' Parameter and WaitForExit are written as named arguments only when they are set, so
             ' the shortest result is Run("file").
             If xparameter <> "" Then
-                mcxRun += ", Parameter := " & Chr(34) & xparameter & Chr(34)
+                mcxRun += ", Parameter := " & Chr(34) & xparameter.Replace("""", """""") & Chr(34)
             End If
 
             If xwait = True Then

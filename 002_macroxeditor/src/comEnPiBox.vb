@@ -99,6 +99,7 @@ Public Class comEnPiBox
         DesGRH.DrawImage(srcBMP, 0, 0, DesBMP.Width + 1, DesBMP.Height + 1)
         ' Later box drawing lands on this fresh preview bitmap. Redrawing from the original
         ' therefore erases any earlier box.
+        If PreGraph IsNot Nothing Then PreGraph.Dispose()
         PreGraph = DesGRH
         Return DesBMP
     End Function
@@ -153,14 +154,20 @@ Public Class comEnPiBox
         ' The preview must be rebuilt before DrawSelRect so the box is drawn on the bitmap now
         ' shown.
         Buffer = FormPreview(OriginalImage, PictureBox1.Height, PictureBox1.Width)
+        Dim OldImage As Image = PictureBox1.Image
         PictureBox1.Image = Buffer
+        If OldImage IsNot Nothing Then OldImage.Dispose()
         DrawSelRect()
     End Sub
 
     Private Sub DrawSelRect()
         SelRect.Location = iStartPos
-        ' A click without a drag, or Clear Mark, makes start equal end, so no box is drawn.
-        If iEndPos.X = iStartPos.X And iEndPos.Y = iStartPos.Y Then Exit Sub
+        ' A click without a drag, or Clear Mark, makes start equal end, so no box is drawn and
+        ' none is left to confirm.
+        If iEndPos.X = iStartPos.X And iEndPos.Y = iStartPos.Y Then
+            SelRect.Size = Size.Empty
+            Exit Sub
+        End If
         ' Moves the location to the top-left corner for any drag direction. Start (50,40) with end
         ' (20,10) gives location (20,10).
         If iStartPos.X > iEndPos.X Or iStartPos.Y > iEndPos.Y Then
@@ -260,11 +267,13 @@ Public Class comEnPiBox
         Dim iw As Integer = d2i(W_Width)
         Dim iymin As Integer = d2i(ymin)
         Dim ixmin As Integer = d2i(xmin)
+        ' The box is cut to the image: a drag that ends outside the control, or rounding at the
+        ' edge, reaches past it.
+        Dim Cut As Rectangle = Rectangle.Intersect(New Rectangle(ixmin, iymin, iw, ih), New Rectangle(Point.Empty, OriginalImage.Size))
+        ixmin = Cut.X : iymin = Cut.Y : iw = Cut.Width : ih = Cut.Height
         Dim CropImg As New Bitmap(iw, ih)
         For js As Integer = 0 To ih - 1 Step 1
             For is1 As Integer = 0 To iw - 1 Step 1
-                ' The scaled box must lie inside OriginalImage, or GetPixel throws
-                ' ArgumentOutOfRangeException.
                 CropImg.SetPixel(is1, js, OriginalImage.GetPixel(ixmin + is1, iymin + js))
             Next
         Next

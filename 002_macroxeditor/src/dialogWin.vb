@@ -73,7 +73,7 @@ Public Class dialogWin
                     ' The current text is used as the starting directory even when it holds a full
                     ' file name.
                     FBrowser.InitialDirectory = oControl.text
-                    FBrowser.Filter = FileFilter
+                    FBrowser.Filter = ElementList.Find(Function(el) el.Name = oControl.Name).Filter
                     If FBrowser.ShowDialog() <> Windows.Forms.DialogResult.OK Then
                         Exit For
                     End If
@@ -82,8 +82,6 @@ Public Class dialogWin
                 End If
             End If
         Next
-        ' The filter is cleared after any browse, even a cancelled one, so later browses in the
-        ' same dialog run with an empty filter.
         FileFilter = ""
     End Sub
     Sub FileBrowserSave(ByVal sender As Object, ByVal e As EventArgs)
@@ -92,7 +90,7 @@ Public Class dialogWin
                 If oControl.tag = sender.tag Then
                     Dim FBrowser As New SaveFileDialog()
                     FBrowser.InitialDirectory = oControl.text
-                    FBrowser.Filter = FileFilter
+                    FBrowser.Filter = ElementList.Find(Function(el) el.Name = oControl.Name).Filter
                     If FBrowser.ShowDialog() <> Windows.Forms.DialogResult.OK Then
                         Exit For
                     End If
@@ -108,8 +106,13 @@ Public Class dialogWin
             If TypeOf (oControl) Is TextBox Then
                 If oControl.tag = sender.tag Then
                     Dim FBrowser As New OpenFileDialog()
-                    ' Plays whatever path is currently typed in the paired text box.
-                    My.Computer.Audio.Play(oControl.text)
+                    ' Plays whatever path is currently typed in the paired text box. Only WAV data
+                    ' plays; any other file, or none, is reported.
+                    Try
+                        My.Computer.Audio.Play(oControl.text)
+                    Catch ex As Exception
+                        MsgBox(ex.Message)
+                    End Try
                     Exit For
                 End If
             End If
@@ -386,8 +389,8 @@ Public Class dialogWin
                 lblText.Text = e.Caption
                 pan.Controls.Add(lblText)
                 ' FileFilter is one field shared by every file-type element. Each Files, FileSave
-                ' or Audio element overwrites it while drawing, so every browse button starts with
-                ' the filter of the last such element drawn.
+                ' or Audio element overwrites it while drawing; a browse button takes the filter
+                ' of its own element.
                 FileFilter = e.Filter
                 Dim myFolder As New TextBox
                 myFolder.Name = e.Name
@@ -581,9 +584,8 @@ Public Class dialogWin
         e.Caption = Caption
         e.ElementType = DialogElement.enumELementType.Audio
         e.DefaultValue = DefaultValue
-        ' The filter is stored on the element but applies only through the shared FileFilter field
-        ' described in DrawElements.
-        e.Filter = "WAV|(*.wav)|MP3|(*.mp3)"
+        ' The browse button takes the filter stored on the element.
+        e.Filter = "WAV|*.wav|MP3|*.mp3"
         ElementList.Add(e)
     End Sub 'Wav oder Mp3 Auswahl
     Sub AddNumber(ByVal Name As String, ByVal Caption As String, Optional ByVal DefaultValue As String = "", Optional ByVal ValueText As String = "")

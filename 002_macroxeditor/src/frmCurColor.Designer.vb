@@ -71,7 +71,7 @@ Partial Class frmCurColor
         'Button1
         '
         Me.Button1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button1.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.Button1.DialogResult = System.Windows.Forms.DialogResult.None
         Me.Button1.Location = New System.Drawing.Point(278, 11)
         Me.Button1.Name = "Button1"
         Me.Button1.Size = New System.Drawing.Size(121, 29)

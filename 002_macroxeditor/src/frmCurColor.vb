@@ -45,7 +45,8 @@ Public Class frmCurColor
                 Result = "CurColorWatch(" + txtX.Text + "," + txtY.Text + "," + TextBox2.Text + ")"
             End If
         End If
-        ' When validation fails Result is still empty, so ReturnValue comes back empty.
+        ' When validation fails the dialog stays open, so the missing field can be filled in.
+        If cFun.SelectedIndex > 0 And Result = "" Then Exit Sub
         ReturnValue = Result
         Me.Close()
     End Sub
@@ -59,9 +60,9 @@ Public Class frmCurColor
     End Sub
 
     Private Sub PictureBox1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseDown
-        If txtX.Text <> "" And txtY.Text <> "" Then
-            ' Puts the cursor back on the last captured point so a new drag starts there. The text
-            ' is converted implicitly, so non-numeric text throws here.
+        If IsNumeric(txtX.Text) And IsNumeric(txtY.Text) Then
+            ' Puts the cursor back on the last captured point so a new drag starts there. Text
+            ' that is no number is left alone.
             Cursor.Position = New Point(txtX.Text, txtY.Text)
         End If
         ' Each 50 ms tick runs DoZoom, about 20 captures per second, until MouseUp disables the

@@ -141,8 +141,9 @@ Public Class frmKey
     End Sub
 
     ''' <summary>
-    ''' KeyPreview lets the form see keys first. The boxes are reset on each key-down so they always
-    ''' show the modifiers held right now.
+    ''' KeyPreview lets the form see keys first. The Ctrl, Alt and Shift boxes are reset on each
+    ''' key-down so they always show the modifiers held right now. The Win box stays set once its
+    ''' key went down: KeyEventArgs has no Win flag, and the first key-up ends the dialog.
     ''' </summary>
     Private Sub frmKey_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
@@ -151,7 +152,6 @@ Public Class frmKey
         chkShift.Checked = False
         chkStrg.Checked = False
         chkAlt.Checked = False
-        chkWin.Checked = False
         If e.Control Then
             chkStrg.Checked = True
         End If
@@ -164,7 +164,7 @@ Public Class frmKey
         Dim val As Integer = e.KeyCode
         Dim z As String = [Enum].GetName(GetType(WindowsInput.Native.VirtualKeyCode), val)
         ' KeyEventArgs has no Win flag, so the Windows key is detected by its name.
-        If z = "WIN" Or z = "RWIN" Then chkWin.Checked = True
+        If z = "LWIN" Or z = "RWIN" Then chkWin.Checked = True
         Me.Text = t & " " & z
     End Sub
 

@@ -38,7 +38,8 @@ Public Class frmWebBrowser
             End If
 
             If oel.GetAttribute("type") = "button" Then
-                cmd = "BrowserClick(" + Chr(34) + oel.InnerText + Chr(34) + "," + Chr(34) + oel.TagName + Chr(34) + ")"
+                ' A button input shows its value attribute as its caption; it has no inner text.
+                cmd = "BrowserClick(" + Chr(34) + oel.GetAttribute("value") + Chr(34) + "," + Chr(34) + oel.TagName + Chr(34) + ")"
                 AddCommand(cmd)
             End If
 

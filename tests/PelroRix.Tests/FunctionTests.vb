@@ -55,6 +55,11 @@ Public Class FunctionTests
             Assert.Equal("size = GetWindowSize(""Calc"")", MCXeditor.mcxGetWindowSize())
             FillDialog(New Dictionary(Of String, String) From {{"title", "Calc"}})
             Assert.Equal("WindowTitle = GetWindowTitle(""Calc"")", MCXeditor.mcxGetWindowTitle())
+            ' Quotes in the typed text are doubled inside the line's string.
+            FillDialog(New Dictionary(Of String, String) From {{"src", "<a href=""x"">"}})
+            Assert.Equal("BrowserSource = ""<a href=""""x"""">""", MCXeditor.mcxBrowserSource1())
+            FillDialog(New Dictionary(Of String, String) From {{"file", "/usr/bin/ls"}, {"parameter", """/tmp/a b"""}})
+            Assert.Equal("Run(""/usr/bin/ls"", Parameter := """"""/tmp/a b"""""")", MCXeditor.mcxRun())
 
             Respond(Of dialogWin)(Sub(d)
                                       d.pan.Controls("Filter").Text = "*.txt"
@@ -69,8 +74,18 @@ Public Class FunctionTests
 
     <Fact>
     Public Sub KeyDialogTakesTheKeyPressedOnTheDisplay()
+        Assert.Equal("Key(""A"")", PressInKeyDialog())
+        ' The left Windows key, down before the letter goes down, stays in the line.
+        Assert.Equal("Win(""A"")", PressInKeyDialog(Keys.LWin, Keys.A))
+    End Sub
+
+    ''' <summary>The keys go down in the Key dialog, then A is pressed on the display.</summary>
+    Private Function PressInKeyDialog(ParamArray downs As Keys()) As String
         Respond(Of frmKey)(Sub(f)
                                Pause(200)
+                               For Each k As Keys In downs
+                                   GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New KeyEventArgs(k)})
+                               Next
                                PressOnDisplay(&H61)
                                ' Without the key the dialog would wait for ever: it is closed after a while.
                                Dim giveUp As New Timer With {.Interval = 3000}
@@ -80,8 +95,8 @@ Public Class FunctionTests
                                                        End Sub
                                giveUp.Start()
                            End Sub)
-        Assert.Equal("Key(""A"")", MCXeditor.mcxKey())
-    End Sub
+        Return MCXeditor.mcxKey()
+    End Function
 
     <Fact>
     Public Sub CurColorWaitTakesThePointAndColourOnTheScreen()
@@ -91,6 +106,11 @@ Public Class FunctionTests
         blue.Show()
         Pause()
         Try
+            ' OK with the fields empty asks for them and keeps the dialog open.
+            Respond(Of frmCurColor)(Sub(f)
+                                        CloseMessageBox()
+                                        f.Button1.PerformClick()
+                                    End Sub)
             Respond(Of frmCurColor)(Sub(f)
                                         Try
                                             ' Where the hand is dragged to, a tick of the dialog's timer reads the point and its colour.
@@ -102,6 +122,7 @@ Public Class FunctionTests
                                         End Try
                                     End Sub)
             Assert.Equal($"CurColorWait({corner.X + 20},{corner.Y + 20},14898176)", MCXeditor.mcxCurColorWait())
+            Assert.Equal("Cursor Position is required", Messages.Last)
         Finally
             blue.Close()
         End Try

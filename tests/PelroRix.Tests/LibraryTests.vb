@@ -90,6 +90,20 @@ Public Class LibraryTests
             Pause(100)
             box.ConfirmSelection.PerformClick()
             Assert.Equal(New Size(500, 400), box.SelectArea.Size)
+            ' A drag that ends outside the picture is cut at the source's edge.
+            ButtonOnDisplay(1, True)
+            Pause(100)
+            Cursor.Position = box.PictureBox1.PointToScreen(New Point(box.PictureBox1.Width + 40, 20))
+            Pause(100)
+            ButtonOnDisplay(1, False)
+            Pause(100)
+            box.ConfirmSelection.PerformClick()
+            Dim cut As Bitmap = box.SelectArea
+            Assert.Equal(New Size(box.PictureBox1.Width * 10 - 600, 300), cut.Size)
+            ' After Clear Mark there is nothing to confirm: the last area stays.
+            box.ClearMark.PerformClick()
+            box.ConfirmSelection.PerformClick()
+            Assert.Same(cut, box.SelectArea)
         Finally
             host.Close()
         End Try
