@@ -88,6 +88,9 @@ Public Shared Function CaptureAll() As Bitmap
 
     Public Function ScreenCropper(Optional ByVal DevFolder As String = "") As String
         Dim imgAll As Bitmap = CaptureAll()
+        ' The shot starts at the lowest screen coordinates (see CaptureAll), which become its 0,0.
+        Dim originX As Integer = Screen.AllScreens.Min(Function(s) s.Bounds.X)
+        Dim originY As Integer = Screen.AllScreens.Min(Function(s) s.Bounds.Y)
         For Each sc In Screen.AllScreens
             Dim frm As New frmCropper()
 
@@ -96,8 +99,7 @@ Public Shared Function CaptureAll() As Bitmap
             frm.Width = sc.Bounds.Width
             frm.Height = sc.Bounds.Height
 
-            ' The shot starts at the lowest screen coordinates (see CaptureAll), which become its 0,0.
-            Dim rr As New Rectangle(sc.Bounds.X - Screen.AllScreens.Min(Function(s) s.Bounds.X), sc.Bounds.Y - Screen.AllScreens.Min(Function(s) s.Bounds.Y), sc.Bounds.Width, sc.Bounds.Height)
+            Dim rr As New Rectangle(sc.Bounds.X - originX, sc.Bounds.Y - originY, sc.Bounds.Width, sc.Bounds.Height)
 
             Dim bnew As Bitmap = imgAll.Clone(rr, System.Drawing.Imaging.PixelFormat.Undefined)
 
