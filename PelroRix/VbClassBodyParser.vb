@@ -20,7 +20,7 @@ Public Class VbClassBodyParser
 
 		' Xor flips this option bit instead of clearing it, so the result depends on the base
 		' default.
-		Me.Options = Me.Options Xor CType(1024, SyntaxOptions)
+		Me.Options = Me.Options Xor SyntaxOptions.CodeCompletionTabs
 	End Sub
 
 	Public Sub New()
@@ -31,14 +31,14 @@ Public Class VbClassBodyParser
 	Protected Function ParseEmptyClass() As Boolean
 		Dim res As Boolean = True
 
-		Dim namespaceNode As ISyntaxNode = New SyntaxNode(Me.TokenPosition, Me.TokenString, 7, CType(2, SyntaxNodeOptions))
+		Dim namespaceNode As ISyntaxNode = New SyntaxNode(Me.TokenPosition, Me.TokenString, 7, SyntaxNodeOptions.Declaration)
 		namespaceNode.Name = namespaceName
-		namespaceNode.Options = namespaceNode.Options Or CType(16, SyntaxNodeOptions)
+		namespaceNode.Options = namespaceNode.Options Or SyntaxNodeOptions.Hidden
 
-		Dim classNode As ISyntaxNode = New SyntaxNode(Me.TokenPosition, Me.TokenString, 8, CType(2, SyntaxNodeOptions))
+		Dim classNode As ISyntaxNode = New SyntaxNode(Me.TokenPosition, Me.TokenString, 8, SyntaxNodeOptions.Declaration)
 		classNode.Name = className
-		classNode.Options = classNode.Options Or CType(16, SyntaxNodeOptions)
-		classNode.AddAttribute(New SyntaxAttribute(Me.TokenPosition, CType(39, NetNodeType).ToString(), "partial"))
+		classNode.Options = classNode.Options Or SyntaxNodeOptions.Hidden
+		classNode.AddAttribute(New SyntaxAttribute(Me.TokenPosition, NetNodeType.Modifier.ToString(), "partial"))
 
 		' Each Push is paired with a Pop in a Finally block, so the tree's current node returns to
 		' the root even if parsing throws.

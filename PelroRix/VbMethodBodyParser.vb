@@ -23,7 +23,7 @@ Public Class VbMethodBodyParser
 		Me.methodName = methodName
 		Me.methodParameters = methodParameters
 
-		Me.Options = Me.Options Xor CType(1024, SyntaxOptions)
+		Me.Options = Me.Options Xor SyntaxOptions.CodeCompletionTabs
 	End Sub
 
 
@@ -81,14 +81,14 @@ Public Class VbMethodBodyParser
 		' any script text.
 		Dim tmpPosition As Point = New Point(-1, -1)
 
-		Dim namespaceNode As ISyntaxNode = New SyntaxNode(tmpPosition, Me.TokenString, 7, CType(2, SyntaxNodeOptions))
+		Dim namespaceNode As ISyntaxNode = New SyntaxNode(tmpPosition, Me.TokenString, 7, SyntaxNodeOptions.Declaration)
 		namespaceNode.Name = namespaceName
-		namespaceNode.Options = namespaceNode.Options Or CType(16, SyntaxNodeOptions)
+		namespaceNode.Options = namespaceNode.Options Or SyntaxNodeOptions.Hidden
 
-		Dim classNode As ISyntaxNode = New SyntaxNode(tmpPosition, Me.TokenString, 8, CType(2, SyntaxNodeOptions))
+		Dim classNode As ISyntaxNode = New SyntaxNode(tmpPosition, Me.TokenString, 8, SyntaxNodeOptions.Declaration)
 		classNode.Name = className
-		classNode.Options = classNode.Options Or CType(16, SyntaxNodeOptions)
-		classNode.AddAttribute(New SyntaxAttribute(Me.TokenPosition, CType(39, NetNodeType).ToString(), "partial"))
+		classNode.Options = classNode.Options Or SyntaxNodeOptions.Hidden
+		classNode.AddAttribute(New SyntaxAttribute(Me.TokenPosition, NetNodeType.Modifier.ToString(), "partial"))
 
 
 		Me.AddNode(namespaceNode)
@@ -126,13 +126,13 @@ Public Class VbMethodBodyParser
 		Dim paramType, paramName As String
 
 		Dim tmpPosition As Point = New Point(-1, -1)
-		Dim parameterNode As ISyntaxNode = New SyntaxNode(tmpPosition, String.Empty, 27, CType(16, SyntaxNodeOptions))
+		Dim parameterNode As ISyntaxNode = New SyntaxNode(tmpPosition, String.Empty, 27, SyntaxNodeOptions.Hidden)
 
 		If paramDeclEnd >= 0 Then
 			paramType = paramDecl.Substring(0, paramDeclEnd).Trim()
 			paramName = paramDecl.Substring(paramDeclEnd).Trim()
 			parameterNode.Name = paramName
-			parameterNode.AddAttribute(New SyntaxAttribute(New Point(-1, -1), CType(36, NetNodeType).ToString(), paramType))
+			parameterNode.AddAttribute(New SyntaxAttribute(New Point(-1, -1), NetNodeType.ParameterType.ToString(), paramType))
 
 			Me.AddNode(parameterNode)
 		Else
@@ -173,9 +173,9 @@ Public Class VbMethodBodyParser
 	Protected Function ParseEmptyMethod() As Boolean
 		Dim res As Boolean = True
 
-		Dim methodNode As ISyntaxNode = New SyntaxNode(Me.TokenPosition, String.Empty, 18, CType(2, SyntaxNodeOptions))
+		Dim methodNode As ISyntaxNode = New SyntaxNode(Me.TokenPosition, String.Empty, 18, SyntaxNodeOptions.Declaration)
 		methodNode.Name = methodName
-		methodNode.Options = methodNode.Options Or CType(16, SyntaxNodeOptions) Or CType(8, SyntaxNodeOptions) Or CType(1, SyntaxNodeOptions)
+		methodNode.Options = methodNode.Options Or SyntaxNodeOptions.Hidden Or SyntaxNodeOptions.Definition Or SyntaxNodeOptions.Outlining
 
 		Me.AddNode(methodNode)
 		Me.SyntaxTree.Push(methodNode)

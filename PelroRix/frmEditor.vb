@@ -407,7 +407,7 @@ Public Class frmEditor
 
     Private Sub frmEditor_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        SEdit.LineStyles.AddLineStyle("breakpoint", Color.White, Color.Red, Color.Empty, 12, CType(1, LineStyleOptions))
+        SEdit.LineStyles.AddLineStyle("breakpoint", Color.White, Color.Red, Color.Empty, 12, LineStyleOptions.BeyondEol)
 
         LogWindow.Close()
         DockableWindow1.Close()
@@ -471,7 +471,7 @@ Public Class frmEditor
         ' LogListMeta is a 1-based VB Collection kept parallel to Loglist.Items, hence
         ' SelectedIndex + 1. The stored line number is 1-based and the editor row is 0-based,
         ' hence the - 1.
-        Me.SEdit.Selection.SetSelection(CType(1, QWhale.Editor.SelectionType), New Rectangle(0, Me.LogListMeta(Loglist.SelectedIndex + 1) - 1, 0, 1))
+        Me.SEdit.Selection.SetSelection(QWhale.Editor.SelectionType.Stream, New Rectangle(0, Me.LogListMeta(Loglist.SelectedIndex + 1) - 1, 0, 1))
 
     End Sub
 
