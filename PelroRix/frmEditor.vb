@@ -185,7 +185,7 @@ Public Class frmEditor
 
     Sub ThreadWorker()
 
-        Dim CSharpCodeProvider As New VBCodeProvider
+        Dim provider As New VBCodeProvider
         Dim cp As New CodeDom.Compiler.CompilerParameters
         cp.GenerateExecutable = False
         Dim FileRefs() As String = _
@@ -241,7 +241,7 @@ Public Class frmEditor
             codex += line & Environment.NewLine
         Next
 
-        Dim CResults = CSharpCodeProvider.CompileAssemblyFromSource(cp, codex)
+        Dim CResults = provider.CompileAssemblyFromSource(cp, codex)
 
 
         Try

@@ -38,7 +38,7 @@ Public Class frmMain
     ''' Function items are read late-bound (key, pic, tag, tags, folder, isFolder, dlg) and keyed by
     ''' tag, as TV1_DoubleClick and KeyWordDialog use it.
     ''' </summary>
-    Private _L As New Collection
+    Private FunctionItems As New Collection
     Private M As New mcx5.MCX5 ' Initialize language object
 
     Public McxEditor As New macroxeditor.MCXeditor("en") 'Initialize MCXeditor with the english language
@@ -67,17 +67,17 @@ Public Class frmMain
     Public Shared Function SetWindowTheme(ByVal hWnd As IntPtr, ByVal appName As String, ByVal partList As String) As Integer
     End Function
 
-    Public Sub Load1()
+    Public Sub LoadFunctionTree()
         ' Load macro functions
-        _L = DirectCast(McxEditor.InitPlugin(), Collection)
+        FunctionItems = DirectCast(McxEditor.InitPlugin(), Collection)
 
         Dim itm As Object
-        For Each itm In _L
+        For Each itm In FunctionItems
             If Not itm.isFolder Then
             End If
         Next
 
-        LoadFunctions(_L, TV1)
+        LoadFunctions(FunctionItems, TV1)
         TV1.Sort()
 
     End Sub
@@ -292,7 +292,7 @@ Public Class frmMain
         ' folder after this call.
         Directory.SetCurrentDirectory(Application.StartupPath)
         CheckMyLicence()
-        Load1()
+        LoadFunctionTree()
         M.LoadLanguage(My.Resources.ResourceManager, "en")
         M.Translate(Me)
 
@@ -431,7 +431,7 @@ Public Class frmMain
     Public Sub CallFunction(ByVal f As String)
         Dim ST() As String = Split(f, ".")
 
-        Dim M = (From itm As Object In _L _
+        Dim M = (From itm As Object In FunctionItems _
                  Where itm.tag Like "*" & f _
                  Select itm)
 
@@ -445,13 +445,13 @@ Public Class frmMain
         Dim key As String = TV1.SelectedNode.Tag
 
         If key <> "" Then
-            If _L.Contains(key) Then
+            If FunctionItems.Contains(key) Then
 
                 Dim F As frmEditor = SandDockManager1.ActiveTabbedDocument.Controls(0)
                 ' Mono's TreeView raises DoubleClick again for each click made while this handler
                 ' runs (Klick waits for one), so the function runs once the double-click is done.
                 BeginInvoke(Sub()
-                                Dim newCode As String = McxEditor.CallFunction(_L(key).dlg, currentDevFolder, currentDevFolder)
+                                Dim newCode As String = McxEditor.CallFunction(FunctionItems(key).dlg, currentDevFolder, currentDevFolder)
                                 AddMyCode(newCode)
                             End Sub)
 
@@ -712,14 +712,14 @@ Public Class frmMain
         If ST <> "" Then
             ' Like treats *, ?, # and [ in the typed word as wildcards. The match is
             ' case-insensitive and must end in "." plus the word.
-            Dim all = (From itm As Object In _L _
+            Dim all = (From itm As Object In FunctionItems _
                       Where itm.tag.ToString.ToLower Like "*." & ST.ToLower _
                       Select itm)
 
             ' Nothing is inserted unless exactly one function matches; zero or several matches do
             ' nothing.
             If all.Count = 1 Then
-                Dim newCode As String = McxEditor.CallFunction(_L(all(0).tag).dlg, "", currentDevFolder)
+                Dim newCode As String = McxEditor.CallFunction(FunctionItems(all(0).tag).dlg, "", currentDevFolder)
                 EditLineCode(newCode)
             End If
 
