@@ -271,16 +271,11 @@ Public Class frmEditor
 
 
     Sub RunThread2()
-        Dim counter As Integer = 0
-        Dim max As Integer = 0
 
 
-        Dim e As Integer = 0
-        Dim totalTasks = 100
 
         ThreadWorking = True
         System.Threading.ThreadPool.QueueUserWorkItem(Sub() ThreadWorker())
-        Dim MethodEx As Boolean = True
         ' Sleep without DoEvents blocks the calling thread until the worker finishes.
         While ThreadWorking
             System.Threading.Thread.Sleep(100)
@@ -358,8 +353,6 @@ Public Class frmEditor
         ' Only entries with a line number get a line style in the editor.
         If LineNumber <> 0 Then
 
-            Dim Pos As Point = SEdit.ScreenToText(0, 0)
-            Dim Myline As Integer = Pos.Y
             Me.SEdit.Source.LineStyles.SetLineStyle(LineNumber - 1, 0)
 
 

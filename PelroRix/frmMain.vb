@@ -383,7 +383,7 @@ Public Class frmMain
         ' still held triggers the capture.
         If KeyControlDown And KeyAltDown And vk = KeyboardHook.VKeys.F12 Then
 
-            Dim fName As String = McxEditor.ScreenCropper(Me.currentDevFolder)
+            McxEditor.ScreenCropper(Me.currentDevFolder)
 
             ' A cancelled crop never reaches CropEnd, so its handler may still be attached.
             RemoveHandler McxEditor.CropEnd, AddressOf CropEnd
@@ -429,7 +429,6 @@ Public Class frmMain
     End Sub
 
     Public Sub CallFunction(ByVal f As String)
-        Dim ST() As String = Split(f, ".")
 
         Dim M = (From itm As Object In FunctionItems _
                  Where itm.tag Like "*" & f _
@@ -447,7 +446,6 @@ Public Class frmMain
         If key <> "" Then
             If FunctionItems.Contains(key) Then
 
-                Dim F As frmEditor = SandDockManager1.ActiveTabbedDocument.Controls(0)
                 ' Mono's TreeView raises DoubleClick again for each click made while this handler
                 ' runs (Klick waits for one), so the function runs once the double-click is done.
                 BeginInvoke(Sub()
@@ -529,7 +527,6 @@ Public Class frmMain
     Public Function SaveMacro(sender As TabbedDocument) As Boolean
 
         Dim F As frmEditor = sender.Controls(0)
-        Dim S As SyntaxEdit = F.Controls("SEdit")
         If F.isNewFile Then
             Return SaveMacroDialog(sender)
         Else
@@ -544,7 +541,6 @@ Public Class frmMain
         If lic.isFull Then
             Dim F As frmEditor = sender.Controls(0)
 
-            Dim S As SyntaxEdit = F.Controls("SEdit")
             Dim SaveFile As New SaveFileDialog
             SaveFile.Title = "Save Macro"
             SaveFile.FileName = F.myFileName
@@ -567,7 +563,6 @@ Public Class frmMain
 
         Dim F As frmEditor = sender.Controls(0)
 
-        Dim S As SyntaxEdit = F.Controls("SEdit")
         Dim SaveFile As New SaveFileDialog
         SaveFile.Title = "Create EXE"
         SaveFile.FileName = Path.GetFileNameWithoutExtension(F.myFileName)
@@ -1087,11 +1082,6 @@ Public Class frmMain
             source_code &= itm & Environment.NewLine
         Next
 
-        Dim sb As New StringBuilder
-        Dim AssemblyTitle As String = "<Assembly: System.Reflection.AssemblyTitle(""[Title]"")> "
-        Dim AssemblyVersion As String = "<Assembly: System.Reflection.AssemblyVersion(""[Version]"")>"
-        sb.AppendLine(AssemblyTitle.Replace("[Title]", "MacroX-EXE"))
-        sb.AppendLine(AssemblyTitle.Replace("[Version]", "1.2.3.4"))
 
         Dim cr As CompilerResults = provider.CompileAssemblyFromSource(cp, New String() {source_code})
 
@@ -1282,7 +1272,6 @@ Public Class frmMain
 
     Public Sub OpenSession()
 
-        Dim SaveFiles As New Collection
         If File.Exists(SessionFile) Then
 
             Dim f As XDocument = XDocument.Load(SessionFile)
@@ -1294,10 +1283,6 @@ Public Class frmMain
             Dim calentry As XName = ns.GetName(calMacros)
             Dim macro As XName = ns.GetName(calMacro)
 
-            Dim attFn As XName = ns.GetName("filename")
-            Dim attWOX As XName = ns.GetName("WindowOriginX")
-            Dim attWOY As XName = ns.GetName("WindowOriginY")
-            Dim attActive As XName = ns.GetName("Active")
 
             Dim i As Integer = 0
             Dim fname As String = ""
@@ -1355,14 +1340,11 @@ Public Class frmMain
 
 
     Public Sub RecordMacro()
-        Dim h As IntPtr = Me.Handle
 
         Dim frmRec As New frmRecorder
         frmRec.ShowDialog()
 
         Dim rt As String = ""
-        Dim F As Form = SandDockManager1.ActiveTabbedDocument.Controls(0)
-        Dim Edit As SyntaxEdit = F.Controls("SEdit")
         rt = frmRec.ReturnAction
         frmRec.Dispose()
         ' Recorder output that is blank or only whitespace is not inserted.

@@ -79,7 +79,6 @@ Partial Public Class MCXeditor
         dwin.AddTXT("value", "Directory", "")
         If dwin.ShowDialog = DialogResult.OK Then
 
-            Dim value As String
             Dim panel As Panel = dwin.GetPanel()
 
             ' The key must match the name given to AddTXT above, or no control is found.
@@ -110,7 +109,6 @@ Partial Public Class MCXeditor
         dwin.AddTXT("value", "Directory", "")
         If dwin.ShowDialog = DialogResult.OK Then
 
-            Dim value As String
             Dim panel As Panel = dwin.GetPanel()
 
             Dim dir As String = GetControl(panel, "value").Text
@@ -140,7 +138,6 @@ Partial Public Class MCXeditor
         dwin.AddTXT("value", "Directory", "")
         If dwin.ShowDialog = DialogResult.OK Then
 
-            Dim value As String
             Dim panel As Panel = dwin.GetPanel()
 
             Dim dir As String = GetControl(panel, "value").Text
@@ -349,7 +346,6 @@ Partial Public Class MCXeditor
         dwin.AddTXT("value", "Directory", "")
         If dwin.ShowDialog = DialogResult.OK Then
 
-            Dim value As String
             Dim panel As Panel = dwin.GetPanel()
 
             Dim dir As String = GetControl(panel, "value").Text
@@ -637,7 +633,6 @@ Partial Public Class MCXeditor
     ''' printer is installed, it returns 0.
     ''' </summary>
     Private Shared Function defualtPrinterId() As Integer
-        Dim liste As New ArrayList
         Dim count As Integer = 0
         ' A new PrintDocument starts with the system default printer, which is how its name is
         ' read here.

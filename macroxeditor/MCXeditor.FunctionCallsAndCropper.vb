@@ -14,9 +14,8 @@ Partial Public Class MCXeditor
         ' With no description, the last dot-separated part of AssemblyName is used, so "A.B.Run"
         ' is shown as "Run".
         If FunctionShortDescription = "" Then
-            Dim asmName As String = AssemblyName
             Dim nameParts() As String
-            nameParts = asmName.Split(".")
+            nameParts = AssemblyName.Split(".")
             FunctionShortDescription = nameParts(nameParts.Count() - 1)
         End If
 

@@ -119,7 +119,6 @@ Partial Public Class MCXeditor
         d.myFunction = "AudioRecord"
 
         d.SetTitle("Start an audio recording")
-        Dim s As New ArrayList()
 
         d.AddFileSaveTXT("filename", "Save as", "", "WAV|*.wav")
 
@@ -342,7 +341,6 @@ Partial Public Class MCXeditor
 
             Dim P As Panel = d.GetPanel()
             mcxSetFileAttribute = ""
-            Dim b As Boolean = False
             mcxSetFileAttribute += "SetFileAttribute(" & Chr(34) & GetControl(P, "file").Text & Chr(34)
 
             Dim xReadOnly, xHidden, xSystem, xArchive As CheckBox

@@ -105,7 +105,6 @@ Public Class dialogWin
         For Each oControl As Object In pan.Controls
             If TypeOf (oControl) Is TextBox Then
                 If oControl.tag = sender.tag Then
-                    Dim FBrowser As New OpenFileDialog()
                     ' Plays whatever path is currently typed in the paired text box. Only WAV data
                     ' plays; any other file, or none, is reported.
                     Try
@@ -253,9 +252,7 @@ Public Class dialogWin
                 ' discarded. Duplicate values each get their own entry.
                 Dim oView As DataView = SortHashtable(oHash)
                 For i As Long = 0 To oView.Count - 1
-                    Dim Key As String
                     Dim Value As String
-                    Key = oView(i).Item("key")
                     Value = oView(i).Item("value")
 
                     myCombo.Items.Add(Value)

@@ -68,8 +68,6 @@ Public Class frmKey
             PressedKey = PressedKey.Replace("VK_", "")
         End If
         Dim bx As String = ""
-        Dim kMod As Boolean = False
-        Dim n As Integer = 0
         Dim ct As String = ""
         Dim success As Boolean = False
         If chkStrg.Checked Then bx &= "<CTRL>"
@@ -107,7 +105,6 @@ Public Class frmKey
             Else
                 ' With no modifier, A gives Key("A").
                 ct = "Key"
-                kMod = True
                 bx = PressedKey
             End If
         End If

@@ -90,8 +90,6 @@ Public Class frmWebBrowser
         Dim Index As Integer = 0
 
         S = H.Document.Forms(Index).GetAttribute("action")
-        Dim method As String = H.Document.Forms(Index).GetAttribute("method")
-        Dim result As String = method + "=" + S
 
         ' Suchen aller Eingabefelder im Formular
 
