@@ -287,7 +287,7 @@ Public Class frmMain
     End Sub
 
     <STAThread()>
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' CleanDevFolder and SaveMacro0 use relative "dev" paths, which only point to the startup
         ' folder after this call.
         Directory.SetCurrentDirectory(Application.StartupPath)
@@ -596,7 +596,7 @@ Public Class frmMain
         Dim S As SyntaxEdit = F.Controls("SEdit")
 
 
-        ' This is a relative path. It resolves under the startup folder only because Form1_Load
+        ' This is a relative path. It resolves under the startup folder only because frmMain_Load
         ' sets the current directory there.
         Dim tmpName As String = "dev\" & F.myCode & "\"
         ' Mono maps backslashes in absolute paths only (CreateDirectory, the zip's folder scan).
@@ -1291,7 +1291,7 @@ Public Class frmMain
                 fname = itm.@filename
                 If File.Exists(fname) Then
 
-                    ' The first existing file goes into the tab NewFile created in Form1_Load.
+                    ' The first existing file goes into the tab NewFile created in frmMain_Load.
                     ' Each later file gets its own new tab. Missing files are skipped, and the
                     ' Index attribute is not read.
                     If i > 0 Then
@@ -1530,7 +1530,7 @@ Public Class frmMain
         StopMacro()
     End Sub
 
-    Private Sub ToolStripButton6_Click(sender As System.Object, e As System.EventArgs) Handles btnStop.Click
+    Private Sub btnStop_Click(sender As System.Object, e As System.EventArgs) Handles btnStop.Click
         StopMacro()
     End Sub
 
