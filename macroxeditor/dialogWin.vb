@@ -38,7 +38,7 @@ Public Class dialogWin
     ''' Controls are built only here, when the form loads. Elements added after the dialog is shown
     ''' are never drawn.
     ''' </summary>
-    Private Sub frmDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub dialogWin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The window caption comes from myFunction, while the heading inside the panel comes from
         ' SetTitle.

@@ -14,7 +14,7 @@ Public Class frmWebBrowser
         AddCommand("BrowserOpen(" + Chr(34) + TextBox1.Text + Chr(34) + ")")
     End Sub
 
-    Private Sub IEDoc_MouseDown(ByVal sender As Object, ByVal e As HtmlElementEventArgs) _
+    Private Sub IEDoc_Click(ByVal sender As Object, ByVal e As HtmlElementEventArgs) _
   Handles IEDoc.Click
         Dim thisform As HtmlElement
         Dim theid As String
