@@ -9,7 +9,6 @@ Public Class dialogWin
     Public ElementList As New List(Of DialogElement)
     Public myDevFolder As String
     Public myFunction As String
-    Public FileFilter As String
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Me.Close()
     End Sub
@@ -82,7 +81,6 @@ Public Class dialogWin
                 End If
             End If
         Next
-        FileFilter = ""
     End Sub
     Sub FileBrowserSave(ByVal sender As Object, ByVal e As EventArgs)
         For Each oControl As Object In pan.Controls
@@ -99,7 +97,6 @@ Public Class dialogWin
                 End If
             End If
         Next
-        FileFilter = ""
     End Sub
     Sub PlayAudio(ByVal sender As Object, ByVal e As EventArgs)
         For Each oControl As Object In pan.Controls
@@ -116,7 +113,6 @@ Public Class dialogWin
                 End If
             End If
         Next
-        FileFilter = ""
     End Sub
 
 
@@ -385,10 +381,7 @@ Public Class dialogWin
                 lblText.Location = New Point(0, iTop)
                 lblText.Text = e.Caption
                 pan.Controls.Add(lblText)
-                ' FileFilter is one field shared by every file-type element. Each Files, FileSave
-                ' or Audio element overwrites it while drawing; a browse button takes the filter
-                ' of its own element.
-                FileFilter = e.Filter
+                ' Each browse button takes the filter of its own element.
                 Dim myFolder As New TextBox
                 myFolder.Name = e.Name
                 myFolder.Text = e.DefaultValue
@@ -414,7 +407,6 @@ Public Class dialogWin
                 lblText.Location = New Point(0, iTop)
                 lblText.Text = e.Caption
                 pan.Controls.Add(lblText)
-                FileFilter = e.Filter
                 Dim myFolder As New TextBox
                 myFolder.Name = e.Name
                 myFolder.Text = e.DefaultValue
@@ -440,7 +432,6 @@ Public Class dialogWin
                 lblText.Location = New Point(0, iTop)
                 lblText.Text = e.Caption
                 pan.Controls.Add(lblText)
-                FileFilter = e.Filter
                 Dim myFolder As New TextBox
                 myFolder.Name = e.Name
                 myFolder.Text = e.DefaultValue
